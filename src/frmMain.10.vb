@@ -267,116 +267,7 @@ Partial Public Class frmMain
             Catch
             End Try
 
-            If My.Settings.SystemLog Then
-                chk_SystemLog.CheckState = CheckState.Checked
-            Else
-                chk_SystemLog.CheckState = CheckState.Unchecked
-            End If
-            ' Pink marks every field written from Settings, whether or not the file contained or
-            ' changed that value.
-            chk_SystemLog.BackColor = Color.Pink
-
-            If Settings.Enable_Blinker Then
-                chk_EnableBlinker.CheckState = CheckState.Checked
-            Else
-                chk_EnableBlinker.CheckState = CheckState.Unchecked
-            End If
-            chk_EnableBlinker.BackColor = Color.Pink
-
-            ' Requires cmb_SetLng to hold at least four items, since lng can be up to 3.
-            cmb_SetLng.SelectedIndex = CInt(Settings.lng)
-            cmb_SetLng.BackColor = Color.Pink
-            txt_MinCodeLenght.Text = Settings.Min_Code_Length.ToString
-            txt_MinCodeLenght.BackColor = Color.Pink
-            ' Turns the stored character code back into its digit: 56 shows as "8".
-            txt_AlarmCode.Text = Chr(Settings.Alarm_Code)
-            txt_AlarmCode.BackColor = Color.Pink
-
-            If Settings.Silent_Alarm Then
-                chk_SilentAlarm.CheckState = CheckState.Checked
-            Else
-                chk_SilentAlarm.CheckState = CheckState.Unchecked
-            End If
-            chk_SilentAlarm.BackColor = Color.Pink
-            If Settings.Ext_Alarm Then
-                chk_ExtAlarm.CheckState = CheckState.Checked
-            Else
-                chk_ExtAlarm.CheckState = CheckState.Unchecked
-            End If
-            chk_ExtAlarm.BackColor = Color.Pink
-            txt_AlarmTime.Text = Settings.Alarm_Time.ToString
-            txt_AlarmTime.BackColor = Color.Pink
-            ' Shows ten times the stored value: an Output_Time of 5 displays as 50, so the allowed
-            ' 3 to 99 shows as 30 to 990.
-            txt_OpenTime.Text = (CMD_SEND_SETTINGS * Settings.Open_Time).ToString
-            txt_OpenTime.BackColor = Color.Pink
-            txt_SafeCount.Text = Settings.Safe_Count.ToString
-            txt_SafeCount.BackColor = Color.Pink
-
-            If Settings.Rq_Repeat_Code Then
-                chk_CodeRepeat.CheckState = CheckState.Checked
-            Else
-                chk_CodeRepeat.CheckState = CheckState.Unchecked
-            End If
-            chk_CodeRepeat.BackColor = Color.Pink
-
-            If Settings.Key_Sound Then
-                chk_KeySound.CheckState = CheckState.Checked
-            Else
-                chk_KeySound.CheckState = CheckState.Unchecked
-            End If
-            chk_KeySound.BackColor = Color.Pink
-
-            If Settings.Open_Sound Then
-                chk_OpenSound.CheckState = CheckState.Checked
-            Else
-                chk_OpenSound.CheckState = CheckState.Unchecked
-            End If
-            chk_OpenSound.BackColor = Color.Pink
-
-            If Settings.Close_Sound Then
-                chk_CloseSound.CheckState = CheckState.Checked
-            Else
-                chk_CloseSound.CheckState = CheckState.Unchecked
-            End If
-            chk_CloseSound.BackColor = Color.Pink
-
-            ' The "000" format pads to three digits: 5 shows as "005". Values of 1000 or more show
-            ' all four digits.
-            txt_SafeOpenDelay0.Text = Settings.SetSafeOpenDelay(0).ToString("000")
-            ' The per-safe delay boxes use LightPink instead of Pink, which sets them apart from
-            ' the general settings.
-            txt_SafeOpenDelay0.BackColor = Color.LightPink
-            txt_SafeCloseDelay0.Text = Settings.SetSafeCloseDelay(0).ToString("000")
-            txt_SafeCloseDelay0.BackColor = Color.LightPink
-            txt_SafeImedDelay0.Text = Settings.SetImediateOpenDelay(0).ToString("000")
-            txt_SafeImedDelay0.BackColor = Color.LightPink
-            txt_SafeLockDelay0.Text = Settings.SetAlarmLockTime(0).ToString("000")
-            txt_SafeLockDelay0.BackColor = Color.LightPink
-            txt_SafeOpenDelay1.Text = Settings.SetSafeOpenDelay(1).ToString("000")
-            txt_SafeOpenDelay1.BackColor = Color.LightPink
-            txt_SafeCloseDelay1.Text = Settings.SetSafeCloseDelay(1).ToString("000")
-            txt_SafeCloseDelay1.BackColor = Color.LightPink
-            txt_SafeImedDelay1.Text = Settings.SetImediateOpenDelay(1).ToString("000")
-            txt_SafeImedDelay1.BackColor = Color.LightPink
-            txt_SafeLockDelay1.Text = Settings.SetAlarmLockTime(1).ToString("000")
-            txt_SafeLockDelay1.BackColor = Color.LightPink
-            txt_SafeOpenDelay2.Text = Settings.SetSafeOpenDelay(2).ToString("000")
-            txt_SafeOpenDelay2.BackColor = Color.LightPink
-            txt_SafeCloseDelay2.Text = Settings.SetSafeCloseDelay(2).ToString("000")
-            txt_SafeCloseDelay2.BackColor = Color.LightPink
-            txt_SafeImedDelay2.Text = Settings.SetImediateOpenDelay(2).ToString("000")
-            txt_SafeImedDelay2.BackColor = Color.LightPink
-            txt_SafeLockDelay2.Text = Settings.SetAlarmLockTime(2).ToString("000")
-            txt_SafeLockDelay2.BackColor = Color.LightPink
-            txt_SafeOpenDelay3.Text = Settings.SetSafeOpenDelay(3).ToString("000")
-            txt_SafeOpenDelay3.BackColor = Color.LightPink
-            txt_SafeCloseDelay3.Text = Settings.SetSafeCloseDelay(3).ToString("000")
-            txt_SafeCloseDelay3.BackColor = Color.LightPink
-            txt_SafeImedDelay3.Text = Settings.SetImediateOpenDelay(3).ToString("000")
-            txt_SafeImedDelay3.BackColor = Color.LightPink
-            txt_SafeLockDelay3.Text = Settings.SetAlarmLockTime(3).ToString("000")
-            txt_SafeLockDelay3.BackColor = Color.LightPink
+            Show_Settings(Color.Pink, Color.LightPink)
 
             ' Shown only after a load that passed every check.
             cmd_Validation.Visible = True
@@ -393,6 +284,123 @@ Partial Public Class frmMain
 
         LoadSettingsFlag = False
 
+    End Sub
+
+    ''' <summary>
+    ''' Writes Settings (and the SystemLog setting) into the settings fields; mark_color is the back
+    ''' colour of the general fields, safe_color that of the per-safe delay boxes.
+    ''' </summary>
+    Public Sub Show_Settings(ByVal mark_color As Color, ByVal safe_color As Color)
+        If My.Settings.SystemLog Then
+            chk_SystemLog.CheckState = CheckState.Checked
+        Else
+            chk_SystemLog.CheckState = CheckState.Unchecked
+        End If
+        ' mark_color marks every field written from Settings, whether or not the file contained or
+        ' changed that value.
+        chk_SystemLog.BackColor = mark_color
+
+        If Settings.Enable_Blinker Then
+            chk_EnableBlinker.CheckState = CheckState.Checked
+        Else
+            chk_EnableBlinker.CheckState = CheckState.Unchecked
+        End If
+        chk_EnableBlinker.BackColor = mark_color
+
+        ' Requires cmb_SetLng to hold at least four items, since lng can be up to 3.
+        cmb_SetLng.SelectedIndex = CInt(Settings.lng)
+        cmb_SetLng.BackColor = mark_color
+        txt_MinCodeLenght.Text = Settings.Min_Code_Length.ToString
+        txt_MinCodeLenght.BackColor = mark_color
+        ' Turns the stored character code back into its digit: 56 shows as "8".
+        txt_AlarmCode.Text = Chr(Settings.Alarm_Code)
+        txt_AlarmCode.BackColor = mark_color
+
+        If Settings.Silent_Alarm Then
+            chk_SilentAlarm.CheckState = CheckState.Checked
+        Else
+            chk_SilentAlarm.CheckState = CheckState.Unchecked
+        End If
+        chk_SilentAlarm.BackColor = mark_color
+        If Settings.Ext_Alarm Then
+            chk_ExtAlarm.CheckState = CheckState.Checked
+        Else
+            chk_ExtAlarm.CheckState = CheckState.Unchecked
+        End If
+        chk_ExtAlarm.BackColor = mark_color
+        txt_AlarmTime.Text = Settings.Alarm_Time.ToString
+        txt_AlarmTime.BackColor = mark_color
+        ' Shows ten times the stored value: an Output_Time of 5 displays as 50, so the allowed
+        ' 3 to 99 shows as 30 to 990.
+        txt_OpenTime.Text = (CMD_SEND_SETTINGS * Settings.Open_Time).ToString
+        txt_OpenTime.BackColor = mark_color
+        txt_SafeCount.Text = Settings.Safe_Count.ToString
+        txt_SafeCount.BackColor = mark_color
+
+        If Settings.Rq_Repeat_Code Then
+            chk_CodeRepeat.CheckState = CheckState.Checked
+        Else
+            chk_CodeRepeat.CheckState = CheckState.Unchecked
+        End If
+        chk_CodeRepeat.BackColor = mark_color
+
+        If Settings.Key_Sound Then
+            chk_KeySound.CheckState = CheckState.Checked
+        Else
+            chk_KeySound.CheckState = CheckState.Unchecked
+        End If
+        chk_KeySound.BackColor = mark_color
+
+        If Settings.Open_Sound Then
+            chk_OpenSound.CheckState = CheckState.Checked
+        Else
+            chk_OpenSound.CheckState = CheckState.Unchecked
+        End If
+        chk_OpenSound.BackColor = mark_color
+
+        If Settings.Close_Sound Then
+            chk_CloseSound.CheckState = CheckState.Checked
+        Else
+            chk_CloseSound.CheckState = CheckState.Unchecked
+        End If
+        chk_CloseSound.BackColor = mark_color
+
+        ' The "000" format pads to three digits: 5 shows as "005". Values of 1000 or more show
+        ' all four digits.
+        txt_SafeOpenDelay0.Text = Settings.SetSafeOpenDelay(0).ToString("000")
+        ' The per-safe delay boxes use safe_color instead of mark_color, which sets them apart
+        ' from the general settings.
+        txt_SafeOpenDelay0.BackColor = safe_color
+        txt_SafeCloseDelay0.Text = Settings.SetSafeCloseDelay(0).ToString("000")
+        txt_SafeCloseDelay0.BackColor = safe_color
+        txt_SafeImedDelay0.Text = Settings.SetImediateOpenDelay(0).ToString("000")
+        txt_SafeImedDelay0.BackColor = safe_color
+        txt_SafeLockDelay0.Text = Settings.SetAlarmLockTime(0).ToString("000")
+        txt_SafeLockDelay0.BackColor = safe_color
+        txt_SafeOpenDelay1.Text = Settings.SetSafeOpenDelay(1).ToString("000")
+        txt_SafeOpenDelay1.BackColor = safe_color
+        txt_SafeCloseDelay1.Text = Settings.SetSafeCloseDelay(1).ToString("000")
+        txt_SafeCloseDelay1.BackColor = safe_color
+        txt_SafeImedDelay1.Text = Settings.SetImediateOpenDelay(1).ToString("000")
+        txt_SafeImedDelay1.BackColor = safe_color
+        txt_SafeLockDelay1.Text = Settings.SetAlarmLockTime(1).ToString("000")
+        txt_SafeLockDelay1.BackColor = safe_color
+        txt_SafeOpenDelay2.Text = Settings.SetSafeOpenDelay(2).ToString("000")
+        txt_SafeOpenDelay2.BackColor = safe_color
+        txt_SafeCloseDelay2.Text = Settings.SetSafeCloseDelay(2).ToString("000")
+        txt_SafeCloseDelay2.BackColor = safe_color
+        txt_SafeImedDelay2.Text = Settings.SetImediateOpenDelay(2).ToString("000")
+        txt_SafeImedDelay2.BackColor = safe_color
+        txt_SafeLockDelay2.Text = Settings.SetAlarmLockTime(2).ToString("000")
+        txt_SafeLockDelay2.BackColor = safe_color
+        txt_SafeOpenDelay3.Text = Settings.SetSafeOpenDelay(3).ToString("000")
+        txt_SafeOpenDelay3.BackColor = safe_color
+        txt_SafeCloseDelay3.Text = Settings.SetSafeCloseDelay(3).ToString("000")
+        txt_SafeCloseDelay3.BackColor = safe_color
+        txt_SafeImedDelay3.Text = Settings.SetImediateOpenDelay(3).ToString("000")
+        txt_SafeImedDelay3.BackColor = safe_color
+        txt_SafeLockDelay3.Text = Settings.SetAlarmLockTime(3).ToString("000")
+        txt_SafeLockDelay3.BackColor = safe_color
     End Sub
 
     Private Sub cmd_settings_read_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_settings_read.Click

@@ -55,7 +55,7 @@ Partial Public Class frmMain
     Friend WithEvents cmd_settings_save As System.Windows.Forms.Button
     Friend WithEvents cmd_settings_read As System.Windows.Forms.Button
 
-  Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+  Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
     ' The port is closed only if its name still appears among the system's port names. Contains
     ' matches substrings, so any listed name that contains CommPort.PortName counts.
     For Each s_Element As String In System.IO.Ports.SerialPort.GetPortNames
@@ -80,7 +80,7 @@ Partial Public Class frmMain
 
 
 
-  Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+  Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
     ' The exit notice goes out here, before the port is closed in FormClosed. It is skipped while
     ' No_Answer_Flag is True.
     If No_Answer_Flag = False Then

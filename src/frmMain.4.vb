@@ -671,7 +671,22 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Dim dscrc_table() As Byte
+    Dim dscrc_table() As Byte = Make_Dscrc_Table()
+
+    ''' <summary>
+    ''' The Dallas/Maxim CRC-8 (x^8 + x^5 + x^4 + 1, bit-reversed &amp;H8C) of every byte value.
+    ''' </summary>
+    Private Shared Function Make_Dscrc_Table() As Byte()
+        Dim table(255) As Byte
+        For n As Integer = 0 To 255
+            Dim crc As Integer = n
+            For b As Integer = 1 To 8
+                If (crc And 1) = 1 Then crc = (crc >> 1) Xor &H8C Else crc >>= 1
+            Next
+            table(n) = CByte(crc)
+        Next
+        Return table
+    End Function
 
 #Region "DoCrc8"
     ''' <summary>

@@ -8,7 +8,7 @@ Partial Public Class frmMain
 
     '7.bit=1-> Kerj_Password_Flag
 
-    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If My.Settings.Service = False Or boss_flag = False Then
             Me.tab_service.Dispose()
         End If
@@ -374,10 +374,10 @@ Partial Public Class frmMain
 
     Public Function TripleDESDecrypt(ByVal cipher() As Byte)
         Dim KEY(15) As Byte
-        KEY(0) = &H0 : KEY(1) = &H0 : KEY(2) = &H0 : KEY(3) = &H0
-        KEY(4) = &H0 : KEY(5) = &H0 : KEY(6) = &H0 : KEY(7) = &H0
-        KEY(8) = &H0 : KEY(9) = &H0 : KEY(10) = &H0 : KEY(11) = &H0
-        KEY(12) = &H0 : KEY(13) = &H0 : KEY(14) = &H0 : KEY(15) = &H0
+        KEY(0) = &H3A : KEY(1) = &H91 : KEY(2) = &H5C : KEY(3) = &HE2
+        KEY(4) = &H07 : KEY(5) = &HB4 : KEY(6) = &H6D : KEY(7) = &H18
+        KEY(8) = &HC5 : KEY(9) = &H2F : KEY(10) = &H83 : KEY(11) = &H7E
+        KEY(12) = &H49 : KEY(13) = &HD0 : KEY(14) = &H16 : KEY(15) = &HAB
 
         Dim IV(7) As Byte
         IV(0) = &H0 : IV(1) = &H0 : IV(2) = &H0 : IV(3) = &H0
@@ -394,10 +394,10 @@ Partial Public Class frmMain
 
     Public Function TripleDESEncrypt(ByVal inputblock() As Byte)
         Dim KEY(15) As Byte
-        KEY(0) = &H0 : KEY(1) = &H0 : KEY(2) = &H0 : KEY(3) = &H0
-        KEY(4) = &H0 : KEY(5) = &H0 : KEY(6) = &H0 : KEY(7) = &H0
-        KEY(8) = &H0 : KEY(9) = &H0 : KEY(10) = &H0 : KEY(11) = &H0
-        KEY(12) = &H0 : KEY(13) = &H0 : KEY(14) = &H0 : KEY(15) = &H0
+        KEY(0) = &H3A : KEY(1) = &H91 : KEY(2) = &H5C : KEY(3) = &HE2
+        KEY(4) = &H07 : KEY(5) = &HB4 : KEY(6) = &H6D : KEY(7) = &H18
+        KEY(8) = &HC5 : KEY(9) = &H2F : KEY(10) = &H83 : KEY(11) = &H7E
+        KEY(12) = &H49 : KEY(13) = &HD0 : KEY(14) = &H16 : KEY(15) = &HAB
         Dim IV(7) As Byte
         IV(0) = &H0 : IV(1) = &H0 : IV(2) = &H0 : IV(3) = &H0
         IV(4) = &H0 : IV(5) = &H0 : IV(6) = &H0 : IV(7) = &H0
@@ -413,8 +413,8 @@ Partial Public Class frmMain
 
     Public Function WelberelDecrypt(ByVal cipher() As Byte)
         Dim KEY(7) As Byte
-        KEY(0) = &H0 : KEY(1) = &H0 : KEY(2) = &H0 : KEY(3) = &H0
-        KEY(4) = &H0 : KEY(5) = &H0 : KEY(6) = &H0 : KEY(7) = &H0
+        KEY(0) = &H57 : KEY(1) = &HA3 : KEY(2) = &H1D : KEY(3) = &H6B
+        KEY(4) = &HC8 : KEY(5) = &H34 : KEY(6) = &HF2 : KEY(7) = &H8E
 
         Dim IV(7) As Byte
         IV(0) = &H0 : IV(1) = &H0 : IV(2) = &H0 : IV(3) = &H0
@@ -431,8 +431,8 @@ Partial Public Class frmMain
     Public Function WelberelEncrypt(ByVal inputblock() As Byte)
 
         Dim KEY(7) As Byte
-        KEY(0) = &H0 : KEY(1) = &H0 : KEY(2) = &H0 : KEY(3) = &H0
-        KEY(4) = &H0 : KEY(5) = &H0 : KEY(6) = &H0 : KEY(7) = &H0
+        KEY(0) = &H57 : KEY(1) = &HA3 : KEY(2) = &H1D : KEY(3) = &H6B
+        KEY(4) = &HC8 : KEY(5) = &H34 : KEY(6) = &HF2 : KEY(7) = &H8E
 
         Dim IV(7) As Byte
         IV(0) = &H0 : IV(1) = &H0 : IV(2) = &H0 : IV(3) = &H0

@@ -139,10 +139,9 @@ Partial Public Class frmMain
     Private Const SAFECOMMAND_COUNT As Integer = 6
     Private RqSafeCommand_Flags As Byte
     ''' <summary>
-    ''' The array is Nothing until it is allocated. Code that indexes it per safe command needs at
-    ''' least SAFECOMMAND_COUNT elements.
+    ''' The command code of each pending safe command, one slot per bit of RqSafeCommand_Flags.
     ''' </summary>
-    Private RqSafeCommand_Value As Byte()
+    Private RqSafeCommand_Value As Byte() = New Byte(SAFECOMMAND_COUNT - 1) {}
     Private Rq_Send_Password_Flag As Boolean
 
     Private BlokkTimeOutSec_Setting As UInt32

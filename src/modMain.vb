@@ -31,9 +31,9 @@ Module modMain
             If My.Computer.FileSystem.FileExists("LngStr.res") = False Then
                 LanguageString = DefLanguageString
             Else
-                ' A wrong header or a read error returns Nothing, and that replaces the defaults
-                ' instead of falling back to them.
+                ' A wrong header or a read error returns Nothing; the defaults are kept then.
                 LanguageString = GetResLngStrFile("LngStr.res")
+                If IsNothing(LanguageString) Then LanguageString = DefLanguageString
             End If
 
 
@@ -42,6 +42,7 @@ Module modMain
                 LogString = DefLogString
             Else
                 LogString = GetResLogStrFile("LogStr.res")
+                If IsNothing(LogString) Then LogString = DefLogString
             End If
 
             If My.Computer.FileSystem.FileExists(My.Application.Info.Title & ".cnt") Then
