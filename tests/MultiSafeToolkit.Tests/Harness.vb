@@ -1,0 +1,158 @@
+Imports System.Reflection
+
+''' <summary>
+''' The safe controller stand-in on a fresh socat pty pair: the program's end is linked under
+''' /dev/ttySMS*, so that SerialPort.GetPortNames lists it.
+''' </summary>
+Public Class StandIn
+    Implements IDisposable
+    Private Shared count As Integer
+    Public ReadOnly PortName As String
+    Private ReadOnly socat As Process
+    Private ReadOnly controller As Process
+
+    Public Sub New()
+        count += 1
+        PortName = "/dev/ttySMS" & Process.GetCurrentProcess().Id & "_" & count
+        Dim stub_end As String = Path.Combine(Path.GetTempPath(), "msafe-stub-" & Process.GetCurrentProcess().Id & "_" & count)
+        socat = Process.Start("socat", "pty,raw,echo=0,link=" & PortName & " pty,raw,echo=0,link=" & stub_end)
+        Harness.WaitFor(Function() File.Exists(PortName) And File.Exists(stub_end), 10)
+        Dim start As New ProcessStartInfo("mono", """" & Harness.Beside("SafeController.exe") & """ " & stub_end) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        controller = Process.Start(start)
+        controller.StandardOutput.ReadLine()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        controller.Kill()
+        socat.Kill()
+        socat.WaitForExit()
+    End Sub
+End Class
+
+''' <summary>
+''' The program as main starts it, against its own stand-in: the built-in text tables, frmMain
+''' registered as the main form, shown, and left until the first status read fills it.
+''' </summary>
+Public Class Session
+    Implements IDisposable
+    Public ReadOnly Controller As New StandIn
+    Public ReadOnly Form As frmMain
+
+    Public Sub New()
+        AppSettings.CommPort = Controller.PortName
+        AppSettings.InitTime = 1
+        LanguageString = DefLanguageString
+        LogString = DefLogString
+        Form = New frmMain
+        Harness.SetMainForm(Form)
+        Form.Show()
+        Harness.WaitFor(Function() Form.lbl_Version.Text <> "", 30)
+    End Sub
+
+    ''' <summary>Logs in with the factory code of user 1 (Enter in the password box).</summary>
+    Public Sub Login(Optional ByVal code As String = "1234")
+        Form.TabControl1.SelectedTab = Form.tab_opration
+        Form.txt_Password.Text = code
+        Harness.Call(Form, "txt_Password_KeyDown", Form.txt_Password, New KeyEventArgs(Keys.Enter))
+        Harness.WaitFor(Function() Form.lbl_UserId.Text <> "", 20)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Form.Main_Timer.Stop()
+        Form.GetConnect_Timer.Stop()
+        Form.CommPort.Close()
+        Harness.SetMainForm(Nothing)
+        Form.Dispose()
+        Controller.Dispose()
+    End Sub
+End Class
+
+Public Module Harness
+    Private ReadOnly answers As New Queue(Of Object)
+    Private answer_timer As Timer
+
+    Friend ReadOnly Property AppSettings As Global.MultiSafeToolkit.My.MySettings
+        Get
+            Return Global.MultiSafeToolkit.My.MySettings.Default
+        End Get
+    End Property
+
+    ''' <summary>A user's click: a check box toggles, then Click is raised.</summary>
+    Public Sub Click(ByVal control As Control)
+        [Call](control, "OnClick", EventArgs.Empty)
+    End Sub
+
+    Public Function Beside(ByVal file_name As String) As String
+        Return Path.Combine(Path.GetDirectoryName(GetType(Harness).Assembly.Location), file_name)
+    End Function
+
+    ''' <summary>Sets modMain's main form, as main does before Application.Run.</summary>
+    Public Sub SetMainForm(ByVal form As frmMain)
+        GetType(frmMain).Assembly.GetType("MultiSafeToolkit.modMain").GetField("mvarMainForm", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, form)
+    End Sub
+
+    ''' <summary>Runs a non-public member of the form, as its event would.</summary>
+    Public Function [Call](ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, args)
+    End Function
+
+    Public Function Field(ByVal target As Object, ByVal name As String) As Object
+        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(target)
+    End Function
+
+    Public Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal seconds As Integer)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        Do Until condition()
+            If watch.Elapsed.TotalSeconds > seconds Then Throw New TimeoutException("condition not met")
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Queues the answers to the next dialogs, the way a user gives them: a DialogResult for a
+    ''' message box, text for an input box (typed, then OK), a path for a file dialog (typed, then
+    ''' the accept button).
+    ''' </summary>
+    Public Sub Answer(ParamArray given() As Object)
+        For Each a As Object In given
+            answers.Enqueue(a)
+        Next
+        If answer_timer Is Nothing Then
+            answer_timer = New Timer With {.Interval = 150}
+            AddHandler answer_timer.Tick, AddressOf AnswerDialog
+            answer_timer.Start()
+        End If
+    End Sub
+
+    Public ReadOnly Property Unanswered As Integer
+        Get
+            Return answers.Count
+        End Get
+    End Property
+
+    Private Sub AnswerDialog(ByVal sender As Object, ByVal e As EventArgs)
+        If answers.Count = 0 Then Return
+        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso Not TypeOf f Is frmMain)
+        If dialog Is Nothing Then Return
+        Dim given As Object = answers.Dequeue()
+        If TypeOf given Is DialogResult Then
+            dialog.DialogResult = CType(given, DialogResult)
+            Return
+        End If
+        Dim controls As List(Of Control) = AllControls(dialog)
+        Dim entry As Control = controls.FirstOrDefault(Function(c) TypeOf c Is TextBox OrElse (TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown))
+        entry.Text = CStr(given)
+        Dim accept As Button = CType(If(dialog.AcceptButton, controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK" OrElse b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save")), Button)
+        accept.PerformClick()
+    End Sub
+
+    Private Function AllControls(ByVal parent As Control) As List(Of Control)
+        Dim result As New List(Of Control)
+        For Each c As Control In parent.Controls
+            result.Add(c)
+            result.AddRange(AllControls(c))
+        Next
+        Return result
+    End Function
+End Module

@@ -1,0 +1,69 @@
+''' <summary>J0, J1, J2, J15: the start, the status bar menu and the system log.</summary>
+Public Class StartTests
+    Implements IClassFixture(Of SessionFixture)
+    Private ReadOnly session As Session
+
+    Public Sub New(ByVal fixture As SessionFixture)
+        session = fixture.Session
+    End Sub
+
+    <Fact>
+    Public Sub J0_the_window_reads_the_status_and_shows_every_tab_in_the_chosen_language()
+        Dim form As frmMain = session.Form
+        Assert.Equal({"Safe operations", "Settings", "Event Log", "Language set"}, form.TabControl1.TabPages.Cast(Of TabPage)().Take(4).Select(Function(t) t.Text).ToArray())
+        Assert.Equal("MultiSafe stand-in fw 1.00", form.lbl_Version.Text)
+        Assert.True(form.grpbox_Password.Enabled)
+        Assert.Equal("1", form.lbl_Records.Text)
+    End Sub
+
+    <Fact>
+    Public Sub J1_choosing_the_port_opens_it_and_saves_the_setting()
+        Dim form As frmMain = session.Form
+        AppSettings.CommPort = "COM1"
+        Harness.Call(form, "Menu_CommPort_DropDownOpening", form.Menu_CommPort, EventArgs.Empty)
+        form.cmb_CommPort.SelectedItem = session.Controller.PortName
+        Assert.True(form.CommPort.IsOpen)
+        Assert.Equal(session.Controller.PortName, form.CommPort.PortName)
+        AppSettings.Reload()
+        Assert.Equal(session.Controller.PortName, AppSettings.CommPort)
+    End Sub
+
+    <Fact>
+    Public Sub J2_choosing_the_language_changes_the_captions_and_saves_it()
+        Dim form As frmMain = session.Form
+        Try
+            form.cmb_Language.SelectedIndex = 1
+            Assert.Equal("Parametres", form.tab_settings.Text)
+            Assert.Equal("Ouverture différée", form.cmd_Open1.Text)
+            AppSettings.Reload()
+            Assert.Equal(2UI, AppSettings.LCID)
+        Finally
+            form.cmb_Language.SelectedIndex = 0
+        End Try
+        Assert.Equal("Settings", form.tab_settings.Text)
+    End Sub
+
+    <Fact>
+    Public Sub J15_system_log_check_box_saves_the_setting_and_the_log_writes_the_day_file()
+        Dim form As frmMain = session.Form
+        form.chk_SystemLog.Checked = False
+        Harness.Click(form.chk_SystemLog)
+        Assert.True(form.chk_SystemLog.Checked)
+        AppSettings.Reload()
+        Assert.True(AppSettings.SystemLog)
+        Dim rows As Integer = form.lvLogger.Items.Count
+        LoggerWrite(Color.Yellow, "Test event", "a line")
+        Assert.Equal(rows + 1, form.lvLogger.Items.Count)
+        Dim day_file As String = Path.Combine(My.Application.Info.DirectoryPath, Now.ToString("yyyy"), Now.ToString("yyyy_MM"), Now.ToString("yyyy_MM_dd"), "app.log")
+        Assert.Contains("Test event" & vbTab & "a line", File.ReadAllText(day_file))
+    End Sub
+End Class
+
+Public Class SessionFixture
+    Implements IDisposable
+    Public ReadOnly Session As New Session
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Session.Dispose()
+    End Sub
+End Class
