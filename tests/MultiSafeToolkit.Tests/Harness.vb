@@ -57,6 +57,18 @@ Public Class Session
         Harness.WaitFor(Function() Form.lbl_UserId.Text <> "", 20)
     End Sub
 
+    ''' <summary>Refreshes the status, reads the event log into its grid and returns its rows.</summary>
+    Public Function ReadLog() As List(Of String())
+        Harness.Click(Form.Menu_Refresh)
+        Form.TabControl1.SelectedTab = Form.tab_safelog
+        Harness.Click(Form.cmd_read_SafeLogg)
+        Return Form.DataGridView_SafeLogg.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)).ToArray()).ToList()
+    End Function
+
+    Public Function LastEvent() As String
+        Return ReadLog().Last()(3)
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Form.Main_Timer.Stop()
         Form.GetConnect_Timer.Stop()
@@ -78,7 +90,7 @@ Public Module Harness
     End Property
 
     ''' <summary>A user's click: a check box toggles, then Click is raised.</summary>
-    Public Sub Click(ByVal control As Control)
+    Public Sub Click(ByVal control As Object)
         [Call](control, "OnClick", EventArgs.Empty)
     End Sub
 
