@@ -8,8 +8,9 @@ Public Class FrameTests
     End Sub
 
     ''' <summary>A controller reply as protocol.md section 2 has it, with every later AA doubled.</summary>
-    Private Function ReplyFrame(ByVal pointer As Integer, ByVal code As Byte, ByVal payload_length As Integer) As List(Of Byte)
-        Dim plain(7 + payload_length - 1) As Byte
+    Private Function ReplyFrame(ByVal pointer As Integer, ByVal code As Byte, ByVal payload() As Byte) As List(Of Byte)
+        Dim plain(7 + payload.Length - 1) As Byte
+        payload.CopyTo(plain, 7)
         plain(0) = 1 : plain(1) = &HE0 : plain(2) = CByte(pointer >> 8) : plain(3) = CByte(pointer And &HFF) : plain(4) = code
         Dim body As New List(Of Byte)({CByte(plain.Length + 2)})
         body.AddRange(CType(form.WelberelEncrypt(plain), Byte()))
@@ -27,6 +28,7 @@ Public Class FrameTests
 
     Private Function CrcOf(ByVal bytes As IEnumerable(Of Byte)) As Integer
         Dim crc As Long = 0
+        form.GetType().GetField("CRC16", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, 0L)
         For Each b As Byte In bytes
             crc = form.DoCrc16(b)
         Next
@@ -40,17 +42,48 @@ Public Class FrameTests
     <Fact>
     Public Sub A_reply_passes_only_with_its_crc_and_pointer_and_a_nack_is_flagged()
         ' 161 bytes of payload make 168 encrypted bytes, so L is AA and is stuffed.
-        Dim frame As List(Of Byte) = ReplyFrame(5, 0, 161)
+        Dim frame As List(Of Byte) = ReplyFrame(5, 0, New Byte(160) {})
         Assert.Equal(Of Byte)({&HAA, &HE0, &HAA, &HAA}, frame.Take(4))
         Assert.True(Accepts(frame, 5))
         Assert.False(Accepts(frame, 6))
         Assert.False(form.N_Ack_Flag)
         frame(frame.Count - 3) = CByte(frame(frame.Count - 3) Xor 1)
         Assert.False(Accepts(frame, 5))
-        Assert.True(Accepts(ReplyFrame(0, frame_nack, 1), 0))
+        Assert.True(Accepts(ReplyFrame(0, frame_nack, New Byte(0) {}), 0))
         Assert.True(form.N_Ack_Flag)
     End Sub
     Private Const frame_nack As Byte = 26
+
+    <Fact>
+    Public Sub A_status_page_shows_user_rights_safes_settings_and_log_counters()
+        Dim page(148 + 4) As Byte
+        page(9) = 2 ' two safes
+        page(15) = &H2C : page(16) = 1 ' safe 1 open delay 300
+        page(47 + 2) = &H31 ' user 3: P, A, S1
+        page(63) = 3
+        page(64) = 1 : page(68) = 7 ' safe 1: open delay running, 7 s
+        page(65) = 3 : page(70) = 4 ' safe 2: locked, 4 s
+        page(78) = 20 : page(80) = 1 : page(82) = 2 : page(84) = 9 : page(85) = 2
+        Text.Encoding.ASCII.GetBytes("V 9.9".PadRight(29)).CopyTo(page, 87)
+        Assert.True(Accepts(ReplyFrame(0, 9, page), 0))
+        Assert.Equal("3", form.lbl_UserId.Text)
+        Assert.True(form.chk_P.Checked And form.chk_A.Checked And form.chk_S1.Checked)
+        Assert.False(form.chk_I.Checked Or form.chk_B.Checked Or form.chk_S2.Checked)
+        Assert.True(form.grpbox_Open1.Enabled)
+        Assert.False(form.grpbox_Open2.Enabled)
+        Assert.False(form.grpbox_Codes.Enabled)
+        Assert.True(form.grpbox_Setting.Enabled And form.grpbox_Safe1.Enabled)
+        Assert.False(form.grpbox_Safe2.Enabled)
+        Assert.Equal("Cancel", form.cmd_Open1.Text)
+        Assert.Equal("7 sec > Safe open", form.lbl_SafeStatus1.Text)
+        Assert.Equal("4 sec < Safe is locked", form.lbl_SafeStatus2.Text)
+        Assert.Equal("300", form.txt_SafeOpenDelay0.Text)
+        Assert.Equal("2", form.txt_SafeCount.Text)
+        Assert.Equal("20", form.lbl_Records.Text)
+        Assert.Equal({1, 2, 9, 2}, {CInt(form.start_page), CInt(form.end_page), CInt(form.start_pointer), CInt(form.logg_pages)})
+        Assert.Equal("V 9.9", form.lbl_Version.Text)
+        Harness.Click(form.Menu_Refresh)
+    End Sub
 
     <Fact>
     Public Sub An_event_record_shows_when_its_crc8_checks_out_and_dashes_when_not()
