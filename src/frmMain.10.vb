@@ -267,7 +267,7 @@ Partial Public Class frmMain
             Catch
             End Try
 
-            Show_Settings(Color.Pink, Color.LightPink)
+            Show_Settings(Color.Pink, Color.Pink, Color.LightPink)
 
             ' Shown only after a load that passed every check.
             cmd_Validation.Visible = True
@@ -287,25 +287,26 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Writes Settings (and the SystemLog setting) into the settings fields; mark_color is the back
-    ''' colour of the general fields, safe_color that of the per-safe delay boxes.
+    ''' Writes Settings (and the SystemLog setting) into the settings fields; check_color is the back
+    ''' colour of the check boxes, mark_color that of the other general fields, safe_color that of
+    ''' the per-safe delay boxes.
     ''' </summary>
-    Public Sub Show_Settings(ByVal mark_color As Color, ByVal safe_color As Color)
+    Public Sub Show_Settings(ByVal check_color As Color, ByVal mark_color As Color, ByVal safe_color As Color)
         If My.Settings.SystemLog Then
             chk_SystemLog.CheckState = CheckState.Checked
         Else
             chk_SystemLog.CheckState = CheckState.Unchecked
         End If
-        ' mark_color marks every field written from Settings, whether or not the file contained or
+        ' The colours mark every field written from Settings, whether or not the file contained or
         ' changed that value.
-        chk_SystemLog.BackColor = mark_color
+        chk_SystemLog.BackColor = check_color
 
         If Settings.Enable_Blinker Then
             chk_EnableBlinker.CheckState = CheckState.Checked
         Else
             chk_EnableBlinker.CheckState = CheckState.Unchecked
         End If
-        chk_EnableBlinker.BackColor = mark_color
+        chk_EnableBlinker.BackColor = check_color
 
         ' Requires cmb_SetLng to hold at least four items, since lng can be up to 3.
         cmb_SetLng.SelectedIndex = CInt(Settings.lng)
@@ -321,13 +322,13 @@ Partial Public Class frmMain
         Else
             chk_SilentAlarm.CheckState = CheckState.Unchecked
         End If
-        chk_SilentAlarm.BackColor = mark_color
+        chk_SilentAlarm.BackColor = check_color
         If Settings.Ext_Alarm Then
             chk_ExtAlarm.CheckState = CheckState.Checked
         Else
             chk_ExtAlarm.CheckState = CheckState.Unchecked
         End If
-        chk_ExtAlarm.BackColor = mark_color
+        chk_ExtAlarm.BackColor = check_color
         txt_AlarmTime.Text = Settings.Alarm_Time.ToString
         txt_AlarmTime.BackColor = mark_color
         ' Shows ten times the stored value: an Output_Time of 5 displays as 50, so the allowed
@@ -342,28 +343,28 @@ Partial Public Class frmMain
         Else
             chk_CodeRepeat.CheckState = CheckState.Unchecked
         End If
-        chk_CodeRepeat.BackColor = mark_color
+        chk_CodeRepeat.BackColor = check_color
 
         If Settings.Key_Sound Then
             chk_KeySound.CheckState = CheckState.Checked
         Else
             chk_KeySound.CheckState = CheckState.Unchecked
         End If
-        chk_KeySound.BackColor = mark_color
+        chk_KeySound.BackColor = check_color
 
         If Settings.Open_Sound Then
             chk_OpenSound.CheckState = CheckState.Checked
         Else
             chk_OpenSound.CheckState = CheckState.Unchecked
         End If
-        chk_OpenSound.BackColor = mark_color
+        chk_OpenSound.BackColor = check_color
 
         If Settings.Close_Sound Then
             chk_CloseSound.CheckState = CheckState.Checked
         Else
             chk_CloseSound.CheckState = CheckState.Unchecked
         End If
-        chk_CloseSound.BackColor = mark_color
+        chk_CloseSound.BackColor = check_color
 
         ' The "000" format pads to three digits: 5 shows as "005". Values of 1000 or more show
         ' all four digits.

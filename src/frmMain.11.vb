@@ -37,7 +37,7 @@ Partial Public Class frmMain
             Settings.SetImediateOpenDelay(s) = StatusWord(page, STATUS_SETTINGS + 31 + 2 * s)
             Settings.SetSafeCloseDelay(s) = StatusWord(page, STATUS_SETTINGS + 39 + 2 * s)
         Next
-        Show_Settings(Color.Empty, Color.Empty)
+        Show_Settings(Color.Empty, SystemColors.Window, SystemColors.Window)
         cmd_Validation.Visible = False
 
         ' Users and rights.

@@ -113,7 +113,7 @@ Public Class FrameTests
 
     <Fact>
     Public Sub J24_a_tds_made_from_an_enc_file_is_accepted_and_a_changed_one_refused()
-        Dim enc_file As String = Path.GetFullPath("firmware.enc")
+        Dim enc_file As String = Harness.NewFile("firmware.enc")
         File.WriteAllText(enc_file, String.Concat(Enumerable.Range(0, 256).Select(Function(i) (i Mod 256).ToString("X2"))))
         Harness.Answer(enc_file)
         Assert.True(form.Make_TDS_File())

@@ -94,6 +94,13 @@ Public Module Harness
         [Call](control, "OnClick", EventArgs.Empty)
     End Sub
 
+    Private ReadOnly work_folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "msafe-tests-" & Guid.NewGuid().ToString("N"))).FullName
+
+    ''' <summary>A path in this run's own folder, for the files a test makes.</summary>
+    Public Function NewFile(ByVal file_name As String) As String
+        Return Path.Combine(work_folder, file_name)
+    End Function
+
     Public Function Beside(ByVal file_name As String) As String
         Return Path.Combine(Path.GetDirectoryName(GetType(Harness).Assembly.Location), file_name)
     End Function
@@ -137,6 +144,9 @@ Public Module Harness
         End If
     End Sub
 
+    ''' <summary>The caption and the texts of the last dialog answered.</summary>
+    Public LastDialogText As String
+
     Public ReadOnly Property Unanswered As Integer
         Get
             Return answers.Count
@@ -148,6 +158,7 @@ Public Module Harness
         Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso Not TypeOf f Is frmMain)
         If dialog Is Nothing Then Return
         Dim given As Object = answers.Dequeue()
+        LastDialogText = dialog.Text & "|" & String.Join("|", dialog.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(f) f.FieldType Is GetType(String)).Select(Function(f) CStr(f.GetValue(dialog))))
         If TypeOf given Is DialogResult Then
             dialog.DialogResult = CType(given, DialogResult)
             Return

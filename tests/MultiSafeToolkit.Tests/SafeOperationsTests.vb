@@ -22,6 +22,7 @@ Public Class SafeOperationsTests
         form.txt_Password.Text = "9999"
         Harness.Click(form.cmd_Password)
         WaitFor(Function() Harness.Unanswered = 0 And form.txt_Password.Text = "")
+        Assert.Contains("Invalid code!", Harness.LastDialogText)
         Assert.Equal("Invalid password", session.LastEvent())
         Assert.False(form.N_Ack_Flag)
     End Sub

@@ -1,0 +1,44 @@
+''' <summary>J20 to J23: the controller's display strings against the stand-in.</summary>
+Public Class LanguageSetTests
+    Implements IClassFixture(Of SessionFixture)
+    Private ReadOnly form As frmMain
+
+    Public Sub New(ByVal fixture As SessionFixture)
+        form = fixture.Session.Form
+        form.TabControl1.SelectedTab = form.tab_languages
+    End Sub
+
+    Private Function Cell(ByVal row As Integer, ByVal column As Integer) As String
+        Return CStr(form.DataGridView1.Rows(row).Cells(column).Value)
+    End Function
+
+    <Fact>
+    Public Sub J20_to_J23_the_table_is_read_edited_saved_loaded_written_and_restored()
+        Harness.Click(form.cmd_Read_Str_Table)
+        Assert.Equal(67, form.DataGridView1.RowCount)
+        Assert.Equal("HU text 05      ", Cell(5, 2))
+        Assert.Equal(67, File.ReadAllLines("StrTable.txt").Length)
+
+        form.DataGridView1.Rows(5).Cells(2).Value = "Uj szoveg"
+        Harness.Call(form, "DataGridView1_CellEndEdit", form.DataGridView1, New DataGridViewCellEventArgs(2, 5))
+        Dim mst_file As String = Harness.NewFile("table.mst")
+        Harness.Answer(mst_file)
+        Harness.Click(form.cmd_SaveToFile)
+        Assert.Contains("EN text 05      ,FR text 05      ,Uj szoveg,SR text 05      ,", File.ReadAllText(mst_file))
+        File.WriteAllText(mst_file, File.ReadAllText(mst_file).Replace("Uj szoveg", "Uj szoveg 16 kar"))
+        Harness.Answer(mst_file)
+        Harness.Click(form.cmd_LoadFromFile)
+        Assert.Equal("Uj szoveg 16 kar", Cell(5, 2))
+
+        Harness.Answer(DialogResult.Yes)
+        Harness.Click(form.cmd_DownLoad_Str_Table)
+        Assert.Equal("Operation success", form.lbl_Status_Message.Text)
+        Harness.Click(form.cmd_Read_Str_Table)
+        Assert.Equal("Uj szoveg 16 kar", Cell(5, 2))
+
+        Harness.Answer(DialogResult.Yes)
+        Harness.Click(form.cmd_Restore_Str_Table)
+        Harness.Click(form.cmd_Read_Str_Table)
+        Assert.Equal("HU text 05      ", Cell(5, 2))
+    End Sub
+End Class
