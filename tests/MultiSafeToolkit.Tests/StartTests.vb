@@ -17,6 +17,28 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub J0_main_with_a_bad_LngStr_res_still_opens_the_window_with_the_built_in_captions()
+        File.WriteAllText("LngStr.res", "no table here" & vbCrLf & "0,Angol,")
+        AppSettings.CommPort = "none"
+        Dim program As New Threading.Thread(AddressOf modMain.main) With {.IsBackground = True}
+        program.SetApartmentState(Threading.ApartmentState.STA)
+        Try
+            program.Start()
+            Harness.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible And Not TypeOf f Is frmMain), 20)
+            Dim box As Form = Application.OpenForms.Cast(Of Form)().First(Function(f) Not TypeOf f Is frmMain)
+            box.Invoke(Sub() box.DialogResult = DialogResult.OK)
+            Harness.WaitFor(Function() Application.OpenForms.OfType(Of frmMain)().Any(Function(f) f IsNot session.Form AndAlso f.Visible), 20)
+            Dim started As frmMain = Application.OpenForms.OfType(Of frmMain)().First(Function(f) f IsNot session.Form)
+            Assert.Equal("Safe operations", CStr(started.Invoke(Function() started.tab_opration.Text)))
+            Assert.Equal("Delayed open", CStr(started.Invoke(Function() started.cmd_Open1.Text)))
+        Finally
+            File.Delete("LngStr.res")
+            AppSettings.CommPort = session.Controller.PortName
+            Harness.SetMainForm(session.Form)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J1_choosing_the_port_opens_it_and_saves_the_setting()
         Dim form As frmMain = session.Form
         AppSettings.CommPort = "COM1"
