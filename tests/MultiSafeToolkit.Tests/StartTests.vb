@@ -31,6 +31,8 @@ Public Class StartTests
             Dim started As frmMain = Application.OpenForms.OfType(Of frmMain)().First(Function(f) f IsNot session.Form)
             Assert.Equal("Safe operations", CStr(started.Invoke(Function() started.tab_opration.Text)))
             Assert.Equal("Delayed open", CStr(started.Invoke(Function() started.cmd_Open1.Text)))
+            ' main ends the process once its window closes, so its thread is parked for good.
+            started.BeginInvoke(Sub() Threading.Thread.Sleep(Threading.Timeout.Infinite))
         Finally
             File.Delete("LngStr.res")
             AppSettings.CommPort = session.Controller.PortName
