@@ -1,12 +1,9 @@
 ''' <summary>J17 to J19: the Event log tab against the stand-in.</summary>
 Public Class EventLogTests
-    Implements IClassFixture(Of SessionFixture)
-    Private ReadOnly session As Session
-    Private ReadOnly form As frmMain
+    Inherits SessionTests
 
     Public Sub New(ByVal fixture As SessionFixture)
-        session = fixture.Session
-        form = session.Form
+        MyBase.New(fixture)
         session.Login()
     End Sub
 

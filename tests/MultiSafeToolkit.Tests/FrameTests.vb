@@ -1,10 +1,9 @@
 ''' <summary>Frames, event log records and .tds files: the encodings the jobs rest on.</summary>
 Public Class FrameTests
-    Implements IClassFixture(Of SessionFixture)
-    Private ReadOnly form As frmMain
+    Inherits SessionTests
 
     Public Sub New(ByVal fixture As SessionFixture)
-        form = fixture.Session.Form
+        MyBase.New(fixture)
     End Sub
 
     ''' <summary>A controller reply as protocol.md section 2 has it, with every later AA doubled.</summary>

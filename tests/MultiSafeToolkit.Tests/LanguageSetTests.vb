@@ -1,10 +1,9 @@
 ''' <summary>J20 to J23: the controller's display strings against the stand-in.</summary>
 Public Class LanguageSetTests
-    Implements IClassFixture(Of SessionFixture)
-    Private ReadOnly form As frmMain
+    Inherits SessionTests
 
     Public Sub New(ByVal fixture As SessionFixture)
-        form = fixture.Session.Form
+        MyBase.New(fixture)
         form.TabControl1.SelectedTab = form.tab_languages
     End Sub
 

@@ -1,12 +1,9 @@
 ''' <summary>J25, J26 and the start's text tables.</summary>
 Public Class ServiceTests
-    Implements IClassFixture(Of SessionFixture)
-    Private ReadOnly session As Session
-    Private ReadOnly form As frmMain
+    Inherits SessionTests
 
     Public Sub New(ByVal fixture As SessionFixture)
-        session = fixture.Session
-        form = session.Form
+        MyBase.New(fixture)
     End Sub
 
     <Fact>

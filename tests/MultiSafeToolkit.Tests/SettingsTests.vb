@@ -1,12 +1,9 @@
 ''' <summary>J9 to J16: the Settings tab against the stand-in.</summary>
 Public Class SettingsTests
-    Implements IClassFixture(Of SessionFixture)
-    Private ReadOnly session As Session
-    Private ReadOnly form As frmMain
+    Inherits SessionTests
 
     Public Sub New(ByVal fixture As SessionFixture)
-        session = fixture.Session
-        form = session.Form
+        MyBase.New(fixture)
         session.Login()
         form.TabControl1.SelectedTab = form.tab_settings
     End Sub

@@ -1,15 +1,13 @@
 ''' <summary>J0, J1, J2, J15: the start, the status bar menu and the system log.</summary>
 Public Class StartTests
-    Implements IClassFixture(Of SessionFixture)
-    Private ReadOnly session As Session
+    Inherits SessionTests
 
     Public Sub New(ByVal fixture As SessionFixture)
-        session = fixture.Session
+        MyBase.New(fixture)
     End Sub
 
     <Fact>
     Public Sub J0_the_window_reads_the_status_and_shows_every_tab_in_the_chosen_language()
-        Dim form As frmMain = session.Form
         Assert.Equal({"Safe operations", "Settings", "Event Log", "Language set"}, form.TabControl1.TabPages.Cast(Of TabPage)().Take(4).Select(Function(t) t.Text).ToArray())
         Assert.Equal("MultiSafe stand-in fw 1.00", form.lbl_Version.Text)
         Assert.True(form.grpbox_Password.Enabled)
@@ -42,7 +40,6 @@ Public Class StartTests
 
     <Fact>
     Public Sub J1_choosing_the_port_opens_it_and_saves_the_setting()
-        Dim form As frmMain = session.Form
         AppSettings.CommPort = "COM1"
         Harness.Call(form, "Menu_CommPort_DropDownOpening", form.Menu_CommPort, EventArgs.Empty)
         form.cmb_CommPort.SelectedItem = session.Controller.PortName
@@ -54,7 +51,6 @@ Public Class StartTests
 
     <Fact>
     Public Sub J2_choosing_the_language_changes_the_captions_and_saves_it()
-        Dim form As frmMain = session.Form
         Try
             form.cmb_Language.SelectedIndex = 1
             Assert.Equal("Parametres", form.tab_settings.Text)
@@ -69,7 +65,6 @@ Public Class StartTests
 
     <Fact>
     Public Sub J15_system_log_check_box_saves_the_setting_and_the_log_writes_the_day_file()
-        Dim form As frmMain = session.Form
         form.chk_SystemLog.Checked = False
         Harness.Click(form.chk_SystemLog)
         Assert.True(form.chk_SystemLog.Checked)
@@ -80,6 +75,18 @@ Public Class StartTests
         Assert.Equal(rows + 1, form.lvLogger.Items.Count)
         Dim day_file As String = Path.Combine(My.Application.Info.DirectoryPath, Now.ToString("yyyy"), Now.ToString("yyyy_MM"), Now.ToString("yyyy_MM_dd"), "app.log")
         Assert.Contains("Test event" & vbTab & "a line", File.ReadAllText(day_file))
+    End Sub
+End Class
+
+''' <summary>Test classes that share one session: the program against its own stand-in.</summary>
+Public MustInherit Class SessionTests
+    Implements IClassFixture(Of SessionFixture)
+    Protected ReadOnly session As Session
+    Protected ReadOnly form As frmMain
+
+    Protected Sub New(ByVal fixture As SessionFixture)
+        session = fixture.Session
+        form = session.Form
     End Sub
 End Class
 
