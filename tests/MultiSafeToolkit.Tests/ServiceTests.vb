@@ -1,13 +1,19 @@
 ''' <summary>J25, J26 and the start's text tables.</summary>
 Public Class ServiceTests
-    Inherits SessionTests
+    Implements IClassFixture(Of ServiceFixture)
+    Private ReadOnly session As Session
+    Private ReadOnly form As frmMain
 
-    Public Sub New(ByVal fixture As SessionFixture)
-        MyBase.New(fixture)
+    Public Sub New(ByVal fixture As ServiceFixture)
+        session = fixture.Session
+        form = session.Form
     End Sub
 
     <Fact>
     Public Sub J25_update_firmware_reset_and_general_reset_are_taken()
+        Assert.Contains(form.tab_service, form.TabControl1.TabPages.Cast(Of TabPage)())
+        form.TabControl1.SelectedTab = form.tab_safelog
+        Assert.True(form.btn_Total_Reset.Visible)
         Harness.Click(form.cmd_UpdateFirmWare)
         Assert.Equal("Operation success", form.lbl_Status_Message.Text)
         Assert.Equal("FirmWare changed", session.LastEvent())

@@ -94,7 +94,23 @@ Public Class SessionFixture
     Implements IDisposable
     Public ReadOnly Session As New Session
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
         Session.Dispose()
+    End Sub
+End Class
+
+''' <summary>A session started with the Service setting on and the boss flag of MultiSafeToolkit.cnt.</summary>
+Public Class ServiceFixture
+    Inherits SessionFixture
+
+    Shared Sub New()
+        boss_flag = True
+        AppSettings.Service = True
+    End Sub
+
+    Public Overrides Sub Dispose()
+        boss_flag = False
+        AppSettings.Service = False
+        MyBase.Dispose()
     End Sub
 End Class
