@@ -9,6 +9,16 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
+    ''' The caption of an open button: Cancel while an open delay runs, else the one its "A" box
+    ''' chooses.
+    ''' </summary>
+    Private Function OpenCaption(ByVal delay_running As Boolean, ByVal imed_box As CheckBox) As String
+        If delay_running Then Return LanguageString(82, LCID_)
+        If imed_box.Checked Then Return LanguageString(80, LCID_)
+        Return LanguageString(79, LCID_)
+    End Function
+
+    ''' <summary>
     ''' Fills the program from a status page: settings, users and rights, the logged-in user, the
     ''' safes, the event log counters and the version. MakeStatus_Flag is True for the duration.
     ''' </summary>
@@ -98,14 +108,8 @@ Partial Public Class frmMain
             open_groups(s).Enabled = may_open
             any_safe = any_safe Or may_open
             open_buttons(s).Enabled = True
-            If state = SAFE_OPEN_DELAY Then
-                open_buttons(s).Text = LanguageString(82, LCID_)
-                any_delay = True
-            ElseIf imed_boxes(s).Checked Then
-                open_buttons(s).Text = LanguageString(80, LCID_)
-            Else
-                open_buttons(s).Text = LanguageString(79, LCID_)
-            End If
+            open_buttons(s).Text = OpenCaption(state = SAFE_OPEN_DELAY, imed_boxes(s))
+            any_delay = any_delay Or (state = SAFE_OPEN_DELAY)
             Select Case state
                 Case SAFE_OPEN_DELAY
                     status_labels(s).Text = seconds + LanguageString(84, LCID_)
@@ -122,13 +126,7 @@ Partial Public Class frmMain
         Next
         grpbox_OpenAll.Enabled = any_safe
         cmd_OpenAll.Enabled = True
-        If any_delay Then
-            cmd_OpenAll.Text = LanguageString(82, LCID_)
-        ElseIf chk_OpenImedAll.Checked Then
-            cmd_OpenAll.Text = LanguageString(80, LCID_)
-        Else
-            cmd_OpenAll.Text = LanguageString(79, LCID_)
-        End If
+        cmd_OpenAll.Text = OpenCaption(any_delay, chk_OpenImedAll)
         For Each imed_box As CheckBox In imed_boxes
             imed_box.Enabled = Rights_A
         Next

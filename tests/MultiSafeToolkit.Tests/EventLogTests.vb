@@ -1,6 +1,6 @@
 ''' <summary>J17 to J19: the Event log tab against the stand-in.</summary>
 Public Class EventLogTests
-    Inherits SessionTests
+    Inherits SessionTests(Of SessionFixture)
 
     Public Sub New(ByVal fixture As SessionFixture)
         MyBase.New(fixture)

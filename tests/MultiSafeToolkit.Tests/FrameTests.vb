@@ -1,6 +1,6 @@
 ''' <summary>Frames, event log records and .tds files: the encodings the jobs rest on.</summary>
 Public Class FrameTests
-    Inherits SessionTests
+    Inherits SessionTests(Of SessionFixture)
 
     Public Sub New(ByVal fixture As SessionFixture)
         MyBase.New(fixture)

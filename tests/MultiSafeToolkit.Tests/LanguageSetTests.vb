@@ -1,6 +1,6 @@
 ''' <summary>J20 to J23: the controller's display strings against the stand-in.</summary>
 Public Class LanguageSetTests
-    Inherits SessionTests
+    Inherits SessionTests(Of SessionFixture)
 
     Public Sub New(ByVal fixture As SessionFixture)
         MyBase.New(fixture)

@@ -1,6 +1,6 @@
 ''' <summary>J3 to J8: the Safe operations tab against the stand-in.</summary>
 Public Class SafeOperationsTests
-    Inherits SessionTests
+    Inherits SessionTests(Of SessionFixture)
 
     Public Sub New(ByVal fixture As SessionFixture)
         MyBase.New(fixture)

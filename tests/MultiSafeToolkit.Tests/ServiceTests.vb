@@ -1,12 +1,9 @@
 ''' <summary>J25, J26 and the start's text tables.</summary>
 Public Class ServiceTests
-    Implements IClassFixture(Of ServiceFixture)
-    Private ReadOnly session As Session
-    Private ReadOnly form As frmMain
+    Inherits SessionTests(Of ServiceFixture)
 
     Public Sub New(ByVal fixture As ServiceFixture)
-        session = fixture.Session
-        form = session.Form
+        MyBase.New(fixture)
     End Sub
 
     <Fact>

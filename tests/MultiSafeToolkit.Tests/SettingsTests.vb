@@ -1,6 +1,6 @@
 ''' <summary>J9 to J16: the Settings tab against the stand-in.</summary>
 Public Class SettingsTests
-    Inherits SessionTests
+    Inherits SessionTests(Of SessionFixture)
 
     Public Sub New(ByVal fixture As SessionFixture)
         MyBase.New(fixture)

@@ -1,6 +1,6 @@
 ''' <summary>J0, J1, J2, J15: the start, the status bar menu and the system log.</summary>
 Public Class StartTests
-    Inherits SessionTests
+    Inherits SessionTests(Of SessionFixture)
 
     Public Sub New(ByVal fixture As SessionFixture)
         MyBase.New(fixture)
@@ -79,12 +79,12 @@ Public Class StartTests
 End Class
 
 ''' <summary>Test classes that share one session: the program against its own stand-in.</summary>
-Public MustInherit Class SessionTests
-    Implements IClassFixture(Of SessionFixture)
+Public MustInherit Class SessionTests(Of TFixture As SessionFixture)
+    Implements IClassFixture(Of TFixture)
     Protected ReadOnly session As Session
     Protected ReadOnly form As frmMain
 
-    Protected Sub New(ByVal fixture As SessionFixture)
+    Protected Sub New(ByVal fixture As TFixture)
         session = fixture.Session
         form = session.Form
     End Sub
