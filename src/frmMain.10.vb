@@ -55,8 +55,13 @@ Partial Public Class frmMain
         If IsNothing(Settings) Then Exit Sub
 
         ' Kept so the catch block can assign it back when any element fails to convert, fails its
-        ' range check, or the closing tag is missing.
+        ' range check, or the closing tag is missing. The delay arrays are copied, since the
+        ' structure copy would share them with Settings.
         oldSettings = Settings
+        oldSettings.SetSafeOpenDelay = Settings.SetSafeOpenDelay.Clone()
+        oldSettings.SetAlarmLockTime = Settings.SetAlarmLockTime.Clone()
+        oldSettings.SetImediateOpenDelay = Settings.SetImediateOpenDelay.Clone()
+        oldSettings.SetSafeCloseDelay = Settings.SetSafeCloseDelay.Clone()
         isXmlOK = False
 
         openFileDialog = New OpenFileDialog

@@ -137,6 +137,7 @@ Partial Public Class frmMain
         grpbox_SpecSettings.Enabled = Rights_P
         cmd_settings_save.Enabled = Rights_P
         cmd_settings_load.Enabled = Rights_P
+        cmd_settings_read.Enabled = Rights_P
         grpbox_Codes.Enabled = Rights_B
         grpbox_UserRights.Enabled = Rights_B
         grpbox_NewPassword.Enabled = Rights_B

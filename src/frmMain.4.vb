@@ -156,8 +156,10 @@ Partial Public Class frmMain
             DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = "    _EMPTY_     "
             str = "    _EMPTY_     "
         End If
-        ' The text is padded to 16 with spaces, and only the first 16 characters are copied.
+        ' The text is padded to 16 with spaces, in the cell too, so that Save as writes fields that
+        ' load back.
         str = str + Space(16 - str.Length)
+        DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = str
         Dim _sor(16) As Byte
 
         For db = 0 To 15

@@ -14,6 +14,14 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub J9_settings_read_from_the_controller_show_in_the_fields()
+        Dim xml_file As String = Harness.NewFile("one_delay.xml")
+        File.WriteAllText(xml_file, "<MultiSafeSettings>" & vbLf & "<Safe1_OpenDelay>20</Safe1_OpenDelay>" & vbLf & "</MultiSafeSettings>")
+        Harness.Answer(xml_file)
+        Harness.Click(form.cmd_settings_load)
+        Assert.Equal("020", form.txt_SafeOpenDelay0.Text)
+        Harness.Click(form.cmd_settings_read)
+        Assert.True(form.cmd_settings_load.Visible)
+        Assert.Equal(SystemColors.Window, form.txt_SafeOpenDelay0.BackColor)
         Assert.True(form.grpbox_Setting.Enabled And form.grpbox_Safe3.Enabled)
         Assert.Equal("010", form.txt_SafeOpenDelay0.Text)
         Assert.Equal("003", form.txt_SafeImedDelay2.Text)
@@ -70,12 +78,17 @@ Public Class SettingsTests
         Assert.Equal(Color.LightPink, form.txt_SafeOpenDelay1.BackColor)
         Assert.True(form.cmd_Validation.Visible)
 
-        File.WriteAllText(xml_file, xml.Replace("<Safe_Count>4<", "<Safe_Count>9<").Replace("<Safe2_OpenDelay>10<", "<Safe2_OpenDelay>44<"))
+        File.WriteAllText(xml_file, xml.Replace("<Safe2_OpenDelay>10<", "<Safe2_OpenDelay>44<").Replace("<Safe4_ImediateOpenDelay>3<", "<Safe4_ImediateOpenDelay>150<"))
         Harness.Answer(xml_file, DialogResult.OK)
         Harness.Click(form.cmd_settings_load)
-        Assert.Contains("Invalid <Safe_Count> : 9", Harness.LastDialogText)
-        Assert.Equal(4, CInt(form.Settings.Safe_Count))
-        Assert.Equal(33, CInt(form.Settings.SetSafeOpenDelay(1)))
+        Assert.Contains("Invalid <Safe4_ImediateOpenDelay> : 150", Harness.LastDialogText)
+        Assert.Equal("033", form.txt_SafeOpenDelay1.Text)
+        Harness.Answer(DialogResult.Yes)
+        Harness.Click(form.cmd_Validation)
+        Refresh()
+        Assert.Equal({"033", "003"}, {form.txt_SafeOpenDelay1.Text, form.txt_SafeImedDelay3.Text})
+        Harness.Answer(DialogResult.Yes)
+        Harness.Click(form.cmd_RestoreSettings)
         Refresh()
     End Sub
 
@@ -97,6 +110,20 @@ Public Class SettingsTests
         Harness.Click(form.cmd_FirmWareDownLoad)
         Assert.Equal("FirmWare changed", session.LastEvent())
         Assert.StartsWith("MultiSafe fw ", form.lbl_Version.Text)
+    End Sub
+
+    <Fact>
+    Public Sub J15_system_log_check_box_saves_the_setting_and_the_log_writes_the_day_file()
+        form.chk_SystemLog.Checked = False
+        Harness.Click(form.chk_SystemLog)
+        Assert.True(form.chk_SystemLog.Checked)
+        AppSettings.Reload()
+        Assert.True(AppSettings.SystemLog)
+        Dim rows As Integer = form.lvLogger.Items.Count
+        LoggerWrite(Color.Yellow, "Test event", "a line")
+        Assert.Equal(rows + 1, form.lvLogger.Items.Count)
+        Dim day_file As String = Path.Combine(My.Application.Info.DirectoryPath, Now.ToString("yyyy"), Now.ToString("yyyy_MM"), Now.ToString("yyyy_MM_dd"), "app.log")
+        Assert.Contains("Test event" & vbTab & "a line", File.ReadAllText(day_file))
     End Sub
 
     <Fact>

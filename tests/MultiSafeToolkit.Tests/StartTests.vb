@@ -1,4 +1,4 @@
-''' <summary>J0, J1, J2, J15: the start, the status bar menu and the system log.</summary>
+''' <summary>J0, J1, J2: the start and the status bar menu.</summary>
 Public Class StartTests
     Inherits SessionTests(Of SessionFixture)
 
@@ -61,20 +61,6 @@ Public Class StartTests
             form.cmb_Language.SelectedIndex = 0
         End Try
         Assert.Equal("Settings", form.tab_settings.Text)
-    End Sub
-
-    <Fact>
-    Public Sub J15_system_log_check_box_saves_the_setting_and_the_log_writes_the_day_file()
-        form.chk_SystemLog.Checked = False
-        Harness.Click(form.chk_SystemLog)
-        Assert.True(form.chk_SystemLog.Checked)
-        AppSettings.Reload()
-        Assert.True(AppSettings.SystemLog)
-        Dim rows As Integer = form.lvLogger.Items.Count
-        LoggerWrite(Color.Yellow, "Test event", "a line")
-        Assert.Equal(rows + 1, form.lvLogger.Items.Count)
-        Dim day_file As String = Path.Combine(My.Application.Info.DirectoryPath, Now.ToString("yyyy"), Now.ToString("yyyy_MM"), Now.ToString("yyyy_MM_dd"), "app.log")
-        Assert.Contains("Test event" & vbTab & "a line", File.ReadAllText(day_file))
     End Sub
 End Class
 
