@@ -24,7 +24,8 @@ Public Class StandIn
 
     Public Sub Dispose() Implements IDisposable.Dispose
         controller.Kill()
-        socat.Kill()
+        ' SIGTERM, so that socat removes its links.
+        Process.Start("kill", socat.Id.ToString).WaitForExit()
         socat.WaitForExit()
     End Sub
 End Class
@@ -89,8 +90,9 @@ Public Module Harness
         End Get
     End Property
 
-    ''' <summary>A user's click: a check box toggles, then Click is raised.</summary>
+    ''' <summary>A user's click: a check box toggles, then Click is raised. A control that is not enabled can't be clicked.</summary>
     Public Sub Click(ByVal control As Object)
+        Assert.True(control.Enabled, control.Name & " is not enabled")
         [Call](control, "OnClick", EventArgs.Empty)
     End Sub
 
