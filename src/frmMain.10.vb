@@ -96,48 +96,48 @@ Partial Public Class frmMain
                                         ' Written to application settings and saved immediately,
                                         ' outside Settings, so assigning oldSettings back in the
                                         ' catch block does not touch it.
-                                        My.Settings.SystemLog = reader.ReadElementString()
+                                        My.Settings.SystemLog = reader.ReadString()
                                         My.Settings.Save()
                                     Case "Open_Sound_Signal"
                                         ' The Boolean elements accept True/False text or a number
                                         ' (zero is False). Any other text throws and aborts the
                                         ' load.
-                                        Settings.Open_Sound = reader.ReadElementString()
+                                        Settings.Open_Sound = reader.ReadString()
                                     Case "Close_Sound_Signal"
-                                        Settings.Close_Sound = reader.ReadElementString()
+                                        Settings.Close_Sound = reader.ReadString()
                                     Case "Keyboard_Sound_Signal"
-                                        Settings.Key_Sound = reader.ReadElementString()
+                                        Settings.Key_Sound = reader.ReadString()
 
                                     Case "Display_Lang_Idx"
                                         ' The narrowing into the UInt16 field throws for values
                                         ' above 65535. The 0 to 3 range matches the index given to
                                         ' cmb_SetLng further down.
-                                        Settings.lng = CUInt(reader.ReadElementString())
+                                        Settings.lng = CUInt(reader.ReadString())
                                         If Settings.lng < 0 Or Settings.lng > 3 Then _
                                             Throw New Exception("Invalid <Display_Lang_Idx> : " & Settings.lng.ToString)
 
                                     Case "Silent_Alarm_Enable"
-                                        Settings.Silent_Alarm = reader.ReadElementString()
+                                        Settings.Silent_Alarm = reader.ReadString()
                                     Case "Code_Repeat_Enable"
-                                        Settings.Rq_Repeat_Code = reader.ReadElementString()
+                                        Settings.Rq_Repeat_Code = reader.ReadString()
                                     Case "Safe_Count"
                                         ' 1 to 4 matches the four slots in each per-safe array.
-                                        Settings.Safe_Count = CUInt(reader.ReadElementString())
+                                        Settings.Safe_Count = CUInt(reader.ReadString())
                                         If Settings.Safe_Count < 1 Or Settings.Safe_Count > 4 Then _
                                             Throw New Exception("Invalid <Safe_Count> : " & Settings.Safe_Count.ToString)
                                     Case "Min_Code_Length"
-                                        Settings.Min_Code_Length = CUInt(reader.ReadElementString())
+                                        Settings.Min_Code_Length = CUInt(reader.ReadString())
                                         If Settings.Min_Code_Length < 2 Or Settings.Min_Code_Length > 8 Then _
                                             Throw New Exception("Invalid <Min_Code_Length> : " & Settings.Min_Code_Length.ToString)
                                     Case "Output_Time"
-                                        Settings.Open_Time = CUInt(reader.ReadElementString())
+                                        Settings.Open_Time = CUInt(reader.ReadString())
                                         If Settings.Open_Time < 3 Or Settings.Open_Time > 99 Then _
                                             Throw New Exception("Invalid <Output_Time> : " & Settings.Open_Time.ToString)
                                     Case "Inactive_Time"
                                         ' Values above 300 (5 * 60) are stored as 0 rather than
                                         ' rejected, so this element never fails its range check.
                                         ' Negative or non-numeric text still throws on conversion.
-                                        value = reader.ReadElementString()
+                                        value = reader.ReadString()
                                         If value > 5 * 60 Then value = 0
                                         My.Settings.Activity_Timeout = value
                                         My.Settings.Save()
@@ -146,87 +146,88 @@ Partial Public Class frmMain
                                         ' of 8 becomes 56. Only digits 7 to 9 (codes 55 to 57)
                                         ' pass. A file value of 208 or more overflows the Byte and
                                         ' throws.
-                                        Settings.Alarm_Code = CByte(reader.ReadElementString()) + 48
+                                        Settings.Alarm_Code = CByte(reader.ReadString()) + 48
                                         If Settings.Alarm_Code < 55 Or Settings.Alarm_Code > 57 Then _
                                             Throw New Exception("Invalid <Alarm_Code> : " & (Settings.Alarm_Code - 48).ToString)
                                     Case "Alarm_Relay_Time"
-                                        Settings.Alarm_Time = CUInt(reader.ReadElementString())
+                                        Settings.Alarm_Time = CUInt(reader.ReadString())
                                         If Settings.Alarm_Time < 1 Or Settings.Alarm_Time > 60 Then _
                                             Throw New Exception("Invalid <Alarm_Relay_Time> : " & Settings.Alarm_Time.ToString)
                                     Case "Status_Sign_Enable"
-                                        Settings.Enable_Blinker = reader.ReadElementString()
+                                        Settings.Enable_Blinker = reader.ReadString()
                                     Case "Ext_Alarm_Enable"
-                                        Settings.Ext_Alarm = reader.ReadElementString()
+                                        Settings.Ext_Alarm = reader.ReadString()
                                     Case "Safe1_OpenDelay"
                                         ' Open delay and alarm lock time accept 0 to 1899,
                                         ' immediate open delay 0 to 99, and close delay 0 to 999,
                                         ' for every safe.
-                                        Settings.SetSafeOpenDelay(0) = CUInt(reader.ReadElementString())
+                                        Settings.SetSafeOpenDelay(0) = CUInt(reader.ReadString())
                                         If Settings.SetSafeOpenDelay(0) < 0 Or Settings.SetSafeOpenDelay(0) > 1899 Then _
                                         Throw New Exception("Invalid <Safe1_OpenDelay> : " & Settings.SetSafeOpenDelay(0).ToString)
                                     Case "Safe1_AlarmLockTime"
-                                        Settings.SetAlarmLockTime(0) = CUInt(reader.ReadElementString())
+                                        Settings.SetAlarmLockTime(0) = CUInt(reader.ReadString())
                                         If Settings.SetAlarmLockTime(0) < 0 Or Settings.SetAlarmLockTime(0) > 1899 Then _
                                         Throw New Exception("Invalid <Safe1_AlarmLockTime> : " & Settings.SetAlarmLockTime(0).ToString)
                                     Case "Safe1_ImediateOpenDelay"
-                                        Settings.SetImediateOpenDelay(0) = CUInt(reader.ReadElementString())
+                                        Settings.SetImediateOpenDelay(0) = CUInt(reader.ReadString())
                                         If Settings.SetImediateOpenDelay(0) < 0 Or Settings.SetImediateOpenDelay(0) > 99 Then _
                                         Throw New Exception("Invalid <Safe1_ImediateOpenDelay> : " & Settings.SetImediateOpenDelay(0).ToString)
                                     Case "Safe1_SafeCloseDelay"
-                                        Settings.SetSafeCloseDelay(0) = CUInt(reader.ReadElementString())
+                                        Settings.SetSafeCloseDelay(0) = CUInt(reader.ReadString())
                                         If Settings.SetSafeCloseDelay(0) < 0 Or Settings.SetSafeCloseDelay(0) > 999 Then _
                                         Throw New Exception("Invalid <Safe1_SafeCloseDelay> : " & Settings.SetSafeCloseDelay(0).ToString)
                                     Case "Safe2_OpenDelay"
-                                        Settings.SetSafeOpenDelay(1) = CUInt(reader.ReadElementString())
+                                        Settings.SetSafeOpenDelay(1) = CUInt(reader.ReadString())
                                         If Settings.SetSafeOpenDelay(1) < 0 Or Settings.SetSafeOpenDelay(1) > 1899 Then _
                                         Throw New Exception("Invalid <Safe2_OpenDelay> : " & Settings.SetSafeOpenDelay(1).ToString)
                                     Case "Safe2_AlarmLockTime"
-                                        Settings.SetAlarmLockTime(1) = CUInt(reader.ReadElementString())
+                                        Settings.SetAlarmLockTime(1) = CUInt(reader.ReadString())
                                         If Settings.SetAlarmLockTime(1) < 0 Or Settings.SetAlarmLockTime(1) > 1899 Then _
                                         Throw New Exception("Invalid <Safe2_AlarmLockTime> : " & Settings.SetAlarmLockTime(1).ToString)
                                     Case "Safe2_ImediateOpenDelay"
-                                        Settings.SetImediateOpenDelay(1) = CUInt(reader.ReadElementString())
+                                        Settings.SetImediateOpenDelay(1) = CUInt(reader.ReadString())
                                         If Settings.SetImediateOpenDelay(1) < 0 Or Settings.SetImediateOpenDelay(1) > 99 Then _
                                         Throw New Exception("Invalid <Safe2_ImediateOpenDelay> : " & Settings.SetImediateOpenDelay(1).ToString)
                                     Case "Safe2_SafeCloseDelay"
-                                        Settings.SetSafeCloseDelay(1) = CUInt(reader.ReadElementString())
+                                        Settings.SetSafeCloseDelay(1) = CUInt(reader.ReadString())
                                         If Settings.SetSafeCloseDelay(1) < 0 Or Settings.SetSafeCloseDelay(1) > 999 Then _
                                         Throw New Exception("Invalid <Safe2_SafeCloseDelay> : " & Settings.SetSafeCloseDelay(1).ToString)
                                     Case "Safe3_OpenDelay"
-                                        Settings.SetSafeOpenDelay(2) = CUInt(reader.ReadElementString())
+                                        Settings.SetSafeOpenDelay(2) = CUInt(reader.ReadString())
                                         If Settings.SetSafeOpenDelay(2) < 0 Or Settings.SetSafeOpenDelay(2) > 1899 Then _
                                         Throw New Exception("Invalid <Safe3_OpenDelay> : " & Settings.SetSafeOpenDelay(2).ToString)
                                     Case "Safe3_AlarmLockTime"
-                                        Settings.SetAlarmLockTime(2) = CUInt(reader.ReadElementString())
+                                        Settings.SetAlarmLockTime(2) = CUInt(reader.ReadString())
                                         If Settings.SetAlarmLockTime(2) < 0 Or Settings.SetAlarmLockTime(2) > 1899 Then _
                                         Throw New Exception("Invalid <Safe3_AlarmLockTime> : " & Settings.SetAlarmLockTime(2).ToString)
                                     Case "Safe3_ImediateOpenDelay"
-                                        Settings.SetImediateOpenDelay(2) = CUInt(reader.ReadElementString())
+                                        Settings.SetImediateOpenDelay(2) = CUInt(reader.ReadString())
                                         If Settings.SetImediateOpenDelay(2) < 0 Or Settings.SetImediateOpenDelay(2) > 99 Then _
                                         Throw New Exception("Invalid <Safe3_ImediateOpenDelay> : " & Settings.SetImediateOpenDelay(2).ToString)
                                     Case "Safe3_SafeCloseDelay"
-                                        Settings.SetSafeCloseDelay(2) = CUInt(reader.ReadElementString())
+                                        Settings.SetSafeCloseDelay(2) = CUInt(reader.ReadString())
                                         If Settings.SetSafeCloseDelay(2) < 0 Or Settings.SetSafeCloseDelay(2) > 999 Then _
                                         Throw New Exception("Invalid <Safe3_SafeCloseDelay> : " & Settings.SetSafeCloseDelay(2).ToString)
                                     Case "Safe4_OpenDelay"
-                                        Settings.SetSafeOpenDelay(3) = CUInt(reader.ReadElementString())
+                                        Settings.SetSafeOpenDelay(3) = CUInt(reader.ReadString())
                                         If Settings.SetSafeOpenDelay(3) < 0 Or Settings.SetSafeOpenDelay(3) > 1899 Then _
                                         Throw New Exception("Invalid <Safe4_OpenDelay> : " & Settings.SetSafeOpenDelay(3).ToString)
                                     Case "Safe4_AlarmLockTime"
-                                        Settings.SetAlarmLockTime(3) = CUInt(reader.ReadElementString())
+                                        Settings.SetAlarmLockTime(3) = CUInt(reader.ReadString())
                                         If Settings.SetAlarmLockTime(3) < 0 Or Settings.SetAlarmLockTime(3) > 1899 Then _
                                         Throw New Exception("Invalid <Safe4_AlarmLockTime> : " & Settings.SetAlarmLockTime(3).ToString)
                                     Case "Safe4_ImediateOpenDelay"
-                                        Settings.SetImediateOpenDelay(3) = CUInt(reader.ReadElementString())
+                                        Settings.SetImediateOpenDelay(3) = CUInt(reader.ReadString())
                                         If Settings.SetImediateOpenDelay(3) < 0 Or Settings.SetImediateOpenDelay(3) > 99 Then _
                                         Throw New Exception("Invalid <Safe4_ImediateOpenDelay> : " & Settings.SetImediateOpenDelay(3).ToString)
                                     Case "Safe4_SafeCloseDelay"
-                                        Settings.SetSafeCloseDelay(3) = CUInt(reader.ReadElementString())
+                                        Settings.SetSafeCloseDelay(3) = CUInt(reader.ReadString())
                                         If Settings.SetSafeCloseDelay(3) < 0 Or Settings.SetSafeCloseDelay(3) > 999 Then _
                                         Throw New Exception("Invalid <Safe4_SafeCloseDelay> : " & Settings.SetSafeCloseDelay(3).ToString)
                                 End Select
-                            ' Element text is already taken by ReadElementString in the element
-                            ' cases, so text nodes need no handling.
+                            ' Element text is already taken by ReadString in the element cases,
+                            ' which stops on the element's end tag, so the next Read comes to the
+                            ' node after it and text nodes need no handling.
                             Case XmlNodeType.Text
                             Case XmlNodeType.EndElement
                                 ' A file counts as valid only once the closing MultiSafeSettings

@@ -288,6 +288,7 @@ Partial Public Class frmMain
             Buffer.BlockCopy(str_table_data, pageIndex * PAGE_SIZE_1, tx_data, 0, PAGE_SIZE_1)
 
             Dim send_Try_Cnt As UInteger = My.Settings.ActionRepeatNumber
+            Dim Ack_Okay As Boolean = False
 
             Do
                 Dim timeOutTimer As New Stopwatch()
@@ -298,7 +299,7 @@ Partial Public Class frmMain
                 timeOutTimer.Stop()
 
                 '--Check COMM port open
-                If CommPort.IsOpen = False Then Exit Sub
+                If CommPort.IsOpen = False Then Exit For
 
                 If SendCommPort(SetPacket_DevMes(pageIndex, 1, &HE0, _
                                             comm_Str, _
@@ -322,9 +323,10 @@ Partial Public Class frmMain
                 End Try
 
                 send_Try_Cnt -= 1
-            Loop Until RecivingProccess(rx_Packet, pageIndex) Or (send_Try_Cnt <= 0)
+                Ack_Okay = RecivingProccess(rx_Packet, pageIndex)
+            Loop Until Ack_Okay Or (send_Try_Cnt <= 0)
 
-            If send_Try_Cnt > 0 Then
+            If Ack_Okay Then
                 LoggerWrite(Color.LimeGreen, "Command Ack: OK!", "")
             Else
                 LoggerWrite(Color.Pink, "No Command Ack! ", " Exit !")
@@ -354,6 +356,7 @@ Partial Public Class frmMain
                 CommPort_Free_Timer.Start()
 
                 Dim send_Try_Cnt As UInteger = My.Settings.ActionRepeatNumber
+                Dim Ack_Okay As Boolean = False
                 Do
                     Dim timeOutTimer As New Stopwatch()
                     timeOutTimer.Start()
@@ -363,7 +366,7 @@ Partial Public Class frmMain
                     timeOutTimer.Stop()
 
                     '--Check COMM port open
-                    If CommPort.IsOpen = False Then Exit Sub
+                    If CommPort.IsOpen = False Then Exit For
 
                     If SendCommPort(SetPacket_DevMes(pageIndex, 1, &HE0, _
                                                 comm_Str, _
@@ -387,9 +390,10 @@ Partial Public Class frmMain
                     End Try
 
                     send_Try_Cnt -= 1
-                Loop Until RecivingProccess(rx_Packet, pageIndex) Or (send_Try_Cnt <= 0)
+                    Ack_Okay = RecivingProccess(rx_Packet, pageIndex)
+                Loop Until Ack_Okay Or (send_Try_Cnt <= 0)
 
-                If send_Try_Cnt > 0 Then
+                If Ack_Okay Then
                     LoggerWrite(Color.LimeGreen, "Command Ack: OK!", "")
                 Else
                     LoggerWrite(Color.Pink, "No Command Ack! ", " Exit !")
@@ -416,6 +420,7 @@ Partial Public Class frmMain
             '=========================================================================
         End If
 
+        ToolStripProgressBar1.Visible = False
         CommPort_Free_Flag = True
         CommPort_Free_Timer.Stop()
         cmd_DownLoad_Str_Table.Enabled = True
@@ -452,6 +457,7 @@ Partial Public Class frmMain
             CommPort_Free_Timer.Start()
 
             Dim send_Try_Cnt As UInteger = My.Settings.ActionRepeatNumber
+            Dim Ack_Okay As Boolean = False
             Do
                 Dim timeOutTimer As New Stopwatch()
                 timeOutTimer.Start()
@@ -461,7 +467,7 @@ Partial Public Class frmMain
                 timeOutTimer.Stop()
 
                 '--Check COMM port open
-                If CommPort.IsOpen = False Then Exit Sub
+                If CommPort.IsOpen = False Then Exit For
 
 
                 If SendCommPort(SetPacket_DevMes(pageIndex, 1, &HE0, _
@@ -485,9 +491,10 @@ Partial Public Class frmMain
                 End Try
 
                 send_Try_Cnt -= 1
-            Loop Until RecivingProccess(rx_Packet, pageIndex) Or (send_Try_Cnt <= 0)
+                Ack_Okay = RecivingProccess(rx_Packet, pageIndex)
+            Loop Until Ack_Okay Or (send_Try_Cnt <= 0)
 
-            If send_Try_Cnt > 0 Then
+            If Ack_Okay Then
                 LoggerWrite(Color.LimeGreen, "Command Ack: OK!", "")
             Else
                 LoggerWrite(Color.Pink, "No Command Ack! ", " Exit !")

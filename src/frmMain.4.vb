@@ -46,8 +46,8 @@ Partial Public Class frmMain
 
 #Region " cmd_LoadFromFile_Click   "
     ''' <summary>
-    ''' Loads a .mst file. The first line must contain the header text, followed by up to 68
-    ''' comma-separated rows of four 16-character texts.
+    ''' Loads a .mst file. The first line must contain the header text, followed by up to 67
+    ''' (SRT_TABLE_LINE) comma-separated rows of four 16-character texts.
     ''' </summary>
     Private Sub cmd_LoadFromFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_LoadFromFile.Click
         Dim OpenFileDialog1 As New OpenFileDialog()
@@ -72,7 +72,7 @@ Partial Public Class frmMain
             End If
 
             Dim fejlec As String = _sr.ReadLine
-            If fejlec.Contains(" *** MultiSafe Controller String Table for Languages *** ") = False Then
+            If fejlec Is Nothing OrElse fejlec.Contains(" *** MultiSafe Controller String Table for Languages *** ") = False Then
                 LoggerWrite(Color.Pink, "String Table File is not valid !", OpenFileDialog1.FileName)
                 _sr.Close()
                 MsgBox(OpenFileDialog1.FileName + vbCrLf + "This is not valid Sring Table file!", MsgBoxStyle.Critical)
@@ -83,7 +83,7 @@ Partial Public Class frmMain
             ' four 17-byte fields at offsets 0, 17, 34 and 51. The 17th byte of each field is
             ' never written here, so it stays zero as the terminator.
             ReDim str_table_data(4607)
-            Do While ((_sr.Peek() >= 0) And (DataGridView1.RowCount < 68))
+            Do While ((_sr.Peek() >= 0) And (DataGridView1.RowCount < SRT_TABLE_LINE))
                 sor = _sr.ReadLine
                 db_str = sor.Split(","c)
                 Try
@@ -156,9 +156,9 @@ Partial Public Class frmMain
             DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = "    _EMPTY_     "
             str = "    _EMPTY_     "
         End If
-        ' The text is padded to 16 with spaces, in the cell too, so that Save as writes fields that
-        ' load back.
-        str = str + Space(16 - str.Length)
+        ' The text is padded or cut to 16 characters, in the cell too, so that Save as writes fields
+        ' that load back.
+        str = Mid(str + Space(16), 1, 16)
         DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = str
         Dim _sor(16) As Byte
 
@@ -223,6 +223,7 @@ Partial Public Class frmMain
             CommPort_Free_Timer.Start()
 
             Dim cmd_repeat_counter As UInt32 = My.Settings.ActionRepeatNumber
+            Dim Ack_Okay As Boolean = False
             Do
                 Dim watch = New Stopwatch()
                 watch.Start()
@@ -232,7 +233,7 @@ Partial Public Class frmMain
                 watch.Stop()
 
                 If CommPort.IsOpen = False Then
-                    Exit Sub
+                    Exit Do
                 End If
                 ' The page number is sent as a high and a low byte: page 1023 gives 3 and 255.
                 Send_Okay = SendCommPort(SetPacket_DevMes(start_page_num, 1, &HE0, command, Fix(start_page_num / 256), start_page_num Mod 256, 0, FrameSending))
@@ -256,12 +257,13 @@ Partial Public Class frmMain
                 End Try
 
                 cmd_repeat_counter = cmd_repeat_counter - 1
+                Ack_Okay = RecivingProccess(FrameSending, start_page_num)
 
-            Loop While (RecivingProccess(FrameSending, start_page_num) = False) And (cmd_repeat_counter > 0)
-            ' A counter left above zero after the loop is taken as an acknowledged page. Reaching
-            ' zero stops the whole read, and processing is then skipped because PageCounter no
-            ' longer equals logg_pages.
-            If cmd_repeat_counter > 0 Then
+            Loop While (Ack_Okay = False) And (cmd_repeat_counter > 0)
+            ' A page that no attempt got accepted (no answer, a failed send or a closed port) stops
+            ' the whole read, and processing is then skipped because PageCounter no longer equals
+            ' logg_pages.
+            If Ack_Okay Then
                 LoggerWrite(Color.LimeGreen, "Command Ack: OK!", "")
             Else
                 LoggerWrite(Color.Pink, "No Command Ack! ", " Exit !")
@@ -455,15 +457,13 @@ Partial Public Class frmMain
             End If
         Else
             ' October mirrors March: before the last Sunday it is still summer time, after it it
-            ' is not.
+            ' is not, and on that Sunday it ends at 02:00 (the hour given is standard time).
             If Day(datum_formatum) < wkdif + 25 Then
                 claDST = True
             ElseIf wkdif > 0 Then
                 claDST = False
-            ElseIf claDST(datum_formatum) Then
-                claDST = Hour(datum_formatum) < 2
             Else
-                claDST = Hour(datum_formatum) < 1
+                claDST = Hour(datum_formatum) < 2
             End If
 
         End If
@@ -491,8 +491,9 @@ Partial Public Class frmMain
         ToolStripProgressBar1.Maximum = DataGridView_SafeLogg.RowCount
         ToolStripProgressBar1.Value = 0
         ToolStripProgressBar1.Visible = True
+        Dim FirstChIn As TextWriter = Nothing
         Try
-            Dim FirstChIn As TextWriter = New StreamWriter(sfd.FileName)
+            FirstChIn = New StreamWriter(sfd.FileName)
             FirstChIn.Write(" *** MultiSafe Event Logg *** ")
             FirstChIn.WriteLine()
             FirstChIn.Write(DataGridView_SafeLogg.Columns(0).HeaderText + ";")
@@ -502,7 +503,8 @@ Partial Public Class frmMain
             FirstChIn.Write(DataGridView_SafeLogg.Columns(4).HeaderText + ";")
             FirstChIn.WriteLine()
             For db = 0 To DataGridView_SafeLogg.RowCount - 1
-                ' A cell with no value throws here, and the catch reports a save error.
+                ' A cell with no value throws here, and the catch closes the file and reports a save
+                ' error.
                 FirstChIn.Write(DataGridView_SafeLogg.Rows(db).Cells(0).Value.ToString() + ";")
                 FirstChIn.Write(DataGridView_SafeLogg.Rows(db).Cells(1).Value.ToString() + ";")
                 FirstChIn.Write(DataGridView_SafeLogg.Rows(db).Cells(2).Value.ToString() + ";")
@@ -519,6 +521,7 @@ Partial Public Class frmMain
             TabControl1.Enabled = True
             lbl_Status_Message.Text = LanguageString(5, LCID_)
         Catch ex As Exception
+            If FirstChIn IsNot Nothing Then FirstChIn.Close()
             LoggerWrite(Color.Pink, "Save File Error:", ex.Message)
             lbl_Status_Message.Text = LanguageString(6, LCID_)
             ToolStripProgressBar1.Visible = False
@@ -712,6 +715,7 @@ Partial Public Class frmMain
         Dim Send_Okay As Boolean
         Dim datagram_len As UInt16
         Dim cmd_repeat_counter As UInt32
+        Dim Ack_Okay As Boolean
 
         If CommPort_Free_Flag = False Then Exit Sub
         If CommPort.IsOpen = False Then Exit Sub
@@ -754,7 +758,7 @@ Partial Public Class frmMain
             watch.Stop()
 
             If CommPort.IsOpen = False Then
-                Exit Sub
+                Exit Do
             End If
 
             Send_Okay = SendCommPort(SetPacket_DevMes(0, 1, &HE0, command, 0, 0, 0, FrameSending))
@@ -775,7 +779,8 @@ Partial Public Class frmMain
                 LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " + CStr(My.Settings.ActionRepeatNumber - cmd_repeat_counter))
             End Try
             cmd_repeat_counter = cmd_repeat_counter - 1
-        Loop While (RecivingProccess(FrameSending, 0) = False) And (cmd_repeat_counter > 0)
+            Ack_Okay = RecivingProccess(FrameSending, 0)
+        Loop While (Ack_Okay = False) And (cmd_repeat_counter > 0)
         ToolStripProgressBar1.Value = 1
         ToolStripProgressBar1.Visible = False
         lbl_RxT.Visible = False
@@ -785,7 +790,7 @@ Partial Public Class frmMain
         ' through GetConnect_Timer.
         GetConnect = False
 
-        If cmd_repeat_counter > 0 Then
+        If Ack_Okay Then
             LoggerWrite(Color.LimeGreen, "Command Ack: OK!", "")
             cmd_Read_Str_Table.Enabled = True
             cmd_Restore_Str_Table.Enabled = True

@@ -22,9 +22,8 @@ Partial Public Class frmMain
         cmb_CommPort.Items.Clear()
         cmb_CommPort.Items.AddRange(commports)
         For i As Integer = commports.GetLowerBound(0) To commports.GetUpperBound(0)
-            ' Contains is a substring match, so the first listed port whose name includes the
-            ' saved name is selected.
-            If commports(i).Contains(My.Settings.CommPort) = True Then
+            ' The listed port with the saved name is selected.
+            If commports(i) = My.Settings.CommPort Then
                 cmb_CommPort.SelectedIndex = i
                 Exit For
             End If

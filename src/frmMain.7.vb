@@ -183,6 +183,7 @@ Partial Public Class frmMain
 
         For i = 0 To (total_len - 1)
             Dim counterX As UInteger = My.Settings.ActionRepeatNumber
+            Dim Ack_Okay As Boolean = False
             ' Up to ActionRepeatNumber attempts. The loop ends on the first reply RecivingProccess
             ' accepts or when the counter reaches 0.
             Do
@@ -193,7 +194,7 @@ Partial Public Class frmMain
                 Loop
                 Local_Timer1.Stop()
 
-                If CommPort.IsOpen = False Then Exit Sub 'глюк последовательного порта, а такое в природе случаеться (при переподключении виртуьального COM-порта)
+                If CommPort.IsOpen = False Then Exit For 'глюк последовательного порта, а такое в природе случаеться (при переподключении виртуьального COM-порта)
 
                 ' For the 47-byte settings image the high length argument is Fix(47 / 256) = 0.
                 If SendCommPort(SetPacket_DevMes(i, 1, 224, packet_type, Fix(RequestData.Length / 256), (RequestData.Length Mod PAGE_SIZE), RequestData.Length, RequestData)) = False Then Exit For
@@ -218,9 +219,10 @@ Partial Public Class frmMain
                     LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " & (My.Settings.ActionRepeatNumber - counterX))
                 End Try
                 counterX -= 1
-            Loop Until (RecivingProccess(recivedBuf, i) = True) Or (counterX <= 0)
+                Ack_Okay = RecivingProccess(recivedBuf, i)
+            Loop Until Ack_Okay Or (counterX <= 0)
 
-            If counterX > 0 Then
+            If Ack_Okay Then
                 LoggerWrite(Color.LimeGreen, "Command Ack: OK!", "")
             Else
                 LoggerWrite(Color.Pink, "No Command Ack! ", " Exit !")
@@ -270,6 +272,7 @@ Partial Public Class frmMain
 
         For i = 0 To (total_len - 1)
             Dim counterX As UInteger = My.Settings.ActionRepeatNumber
+            Dim Ack_Okay As Boolean = False
             Do
 
                 Dim Local_Timer1 As New Stopwatch
@@ -280,7 +283,7 @@ Partial Public Class frmMain
                 Local_Timer1.Stop()
 
                 If CommPort.IsOpen = False Then
-                    Exit Sub 'глюк последовательного порта, а такое в природе случаеться (при переподключении виртуьального COM-порта)
+                    Exit For 'глюк последовательного порта, а такое в природе случаеться (при переподключении виртуьального COM-порта)
                 End If
 
                 ' Restoring factory settings carries no payload: all three length arguments are 0.
@@ -300,9 +303,10 @@ Partial Public Class frmMain
                     LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " & (My.Settings.ActionRepeatNumber - counterX))
                 End Try
                 counterX -= 1
-            Loop Until (RecivingProccess(RequestData, i) = True) Or (counterX <= 0)
+                Ack_Okay = RecivingProccess(RequestData, i)
+            Loop Until Ack_Okay Or (counterX <= 0)
 
-            If counterX > 0 Then
+            If Ack_Okay Then
                 LoggerWrite(Color.LimeGreen, "Command Ack: OK!", "")
             Else
                 LoggerWrite(Color.Pink, "No Command Ack! ", " Exit !")
@@ -371,6 +375,7 @@ Partial Public Class frmMain
 
             Buffer.BlockCopy(FirmWareBuffer, i * pack_len, RequestData, 0, pack_len)
             Dim counter As UInteger = My.Settings.ActionRepeatNumber
+            Dim Ack_Okay As Boolean = False
             Do
 
                 Dim Local_Timer1 As New Stopwatch
@@ -380,7 +385,7 @@ Partial Public Class frmMain
                 Loop
                 Local_Timer1.Stop()
 
-                If CommPort.IsOpen = False Then Exit Sub 'глюк последовательного порта, а такое в природе случаеться (при переподключении виртуьального COM-порта)
+                If CommPort.IsOpen = False Then Exit For 'глюк последовательного порта, а такое в природе случаеться (при переподключении виртуьального COM-порта)
 
                 ' Each attempt carries page index i, so a repeated attempt resends the same page
                 ' rather than the next one.
@@ -399,9 +404,10 @@ Partial Public Class frmMain
                     LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " & (My.Settings.ActionRepeatNumber - counter))
                 End Try
                 counter -= 1
-            Loop Until (RecivingProccess(recivedBuf, i) = True) Or (counter <= 0)
+                Ack_Okay = RecivingProccess(recivedBuf, i)
+            Loop Until Ack_Okay Or (counter <= 0)
 
-            If counter > 0 Then
+            If Ack_Okay Then
                 LoggerWrite(Color.LimeGreen, "Command Ack: OK!", "")
             Else
                 LoggerWrite(Color.Pink, "No Command Ack! ", " Exit !")
@@ -430,6 +436,7 @@ Partial Public Class frmMain
                 CommPort_Free_Timer.Start()
 
                 Dim counter As UInteger = My.Settings.ActionRepeatNumber
+                Dim Ack_Okay As Boolean = False
                 Do
 
                     Dim Local_Timer1 As New Stopwatch
@@ -439,7 +446,7 @@ Partial Public Class frmMain
                     Loop
                     Local_Timer1.Stop()
 
-                    If CommPort.IsOpen = False Then Exit Sub 'глюк последовательного порта, а такое в природе случаеться (при переподключении виртуьального COM-порта)
+                    If CommPort.IsOpen = False Then Exit For 'глюк последовательного порта, а такое в природе случаеться (при переподключении виртуьального COM-порта)
 
                     ' Exit For here leaves the page loop entirely, so i stays below total_len and
                     ' the comparison below is skipped.
@@ -458,9 +465,10 @@ Partial Public Class frmMain
                         LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " & (My.Settings.ActionRepeatNumber - counter))
                     End Try
                     counter -= 1
-                Loop Until (RecivingProccess(recivedBuf, i) = True) Or (counter <= 0)
+                    Ack_Okay = RecivingProccess(recivedBuf, i)
+                Loop Until Ack_Okay Or (counter <= 0)
 
-                If counter > 0 Then
+                If Ack_Okay Then
                     LoggerWrite(Color.LimeGreen, "Command Ack: OK!", "")
                 Else
                     LoggerWrite(Color.Pink, "No Command Ack! ", " Exit !")

@@ -75,6 +75,7 @@ Partial Public Class frmMain
                 _t = CByte(_i)
                 _repeat = My.Settings.ActionRepeatNumber
                 _serialdata = Nothing
+                Dim _ack As Boolean = False
 
                 Do
                     Dim _TimeOut As New Stopwatch
@@ -91,7 +92,7 @@ Partial Public Class frmMain
                         Exit Do
                     End If
 
-                    _TimeOut.Start()
+                    _TimeOut.Restart()
                     Do Until _TimeOut.ElapsedMilliseconds >= 50
                         Application.DoEvents()
                     Loop
@@ -101,16 +102,17 @@ Partial Public Class frmMain
                     Catch ex As Exception
                     End Try
                     _repeat -= 1
-                Loop While Not RecivingProccess(_serialdata, 0) And _repeat > 0
+                    _ack = RecivingProccess(_serialdata, 0)
+                Loop While Not _ack And _repeat > 0
 
-                If _repeat > 0 Then
+                If _ack Then
                     If (RqSafeCommand_Flags And (2 ^ _i)) = (2 ^ _i) Then
                         RqSafeCommand_Flags = RqSafeCommand_Flags And Not (2 ^ _i)
                     End If
 
                     If _i > 0 Then
                         If RqSafeCommand_Flags And (2 ^ _i) - 1 Then
-                            _i = 0
+                            _i = -1
                         End If
                     End If
                 Else
@@ -211,7 +213,7 @@ Partial Public Class frmMain
 
     Private Sub cmd_Alarm_Click(sender As Object, e As EventArgs) Handles cmd_Alarm.Click
         Activity_Counter = Activity_Counter_Setting
-        cmd_OpenAll.Enabled = False
+        cmd_Alarm.Enabled = False
         RqSafeCommand_Flags = RqSafeCommand_Flags Or &H1
         RqSafeCommand_Value(0) = CMD_PC_ALARM
 
@@ -224,6 +226,8 @@ Partial Public Class frmMain
         Dim _repeat As UInt32
         Dim _t As Byte
         Dim _serialdata() As Byte
+        Dim _reply() As Byte = Nothing
+        Dim _ack As Boolean = False
 
         password = Trim(password)
         If password.Length < 2 Or password.Length > 8 Then
@@ -268,20 +272,21 @@ Partial Public Class frmMain
                 Exit Do
             End If
 
-            _TimeOut.Start()
+            _TimeOut.Restart()
             Do Until _TimeOut.ElapsedMilliseconds >= 50
                 Application.DoEvents()
             Loop
             _TimeOut.Stop()
 
             Try
-                _serialdata = GetSerialData(14)
+                _reply = GetSerialData(14)
             Catch ex As Exception
             End Try
             _repeat -= 1
-        Loop While Not RecivingProccess(_serialdata, 0) And _repeat > 0
+            _ack = RecivingProccess(_reply, 0)
+        Loop While Not _ack And _repeat > 0
 
-        If _repeat > 0 Then
+        If _ack Then
             CommPort_Free_Flag = True
             CommPort_Free_Timer.Stop()
 
@@ -605,6 +610,8 @@ Partial Public Class frmMain
         Dim _repeat As UInt32
         Dim _t As Byte
         Dim _serialdata() As Byte
+        Dim _reply() As Byte = Nothing
+        Dim _ack As Boolean = False
 
         usercode = usercode.Trim
         If Not IsNumeric(usercode) Then
@@ -649,20 +656,21 @@ Partial Public Class frmMain
                 Exit Do
             End If
 
-            _TimeOut.Start()
+            _TimeOut.Restart()
             Do Until _TimeOut.ElapsedMilliseconds >= 50
                 Application.DoEvents()
             Loop
             _TimeOut.Stop()
             Try
-                _serialdata = GetSerialData(14)
+                _reply = GetSerialData(14)
             Catch ex As Exception
 
             End Try
             _repeat -= 1
-        Loop While Not RecivingProccess(_serialdata, 0) And _repeat > 0
+            _ack = RecivingProccess(_reply, 0)
+        Loop While Not _ack And _repeat > 0
 
-        If _repeat > 0 Then
+        If _ack Then
             CommPort_Free_Flag = True
             CommPort_Free_Timer.Stop()
             If N_Ack_Flag Then
@@ -688,7 +696,7 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        If Not txt_NewPassword1.Text Like txt_NewPassword2.Text Then
+        If txt_NewPassword1.Text <> txt_NewPassword2.Text Then
             MessageBox.Show(LanguageString(89, LCID_), grpbox_NewPassword.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End If

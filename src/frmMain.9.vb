@@ -59,7 +59,7 @@ Partial Public Class frmMain
 
         i = My.Settings.ActionRepeatNumber
         ' A Do...Loop While body runs at least once. i counts the remaining attempts, and it
-        ' reaches 0 only when every attempt went unacknowledged.
+        ' reaches 0 only when every attempt went unacknowledged or a send failed.
         Do
 
             Dim TSWX As New Stopwatch
@@ -77,6 +77,7 @@ Partial Public Class frmMain
             End If
 
             If Not SendCommPort(SetPacket_DevMes(0, 1, &HE0, Command, 0, user, InData.Length, InData)) Then
+                i = 0
                 Exit Do
             End If
 
@@ -162,6 +163,7 @@ Partial Public Class frmMain
 
                 ' Command code 0 is sent with no data; only the acknowledgement is checked.
                 If Not SendCommPort(SetPacket_DevMes(0, 1, &HE0, Command, 0, 0, 0, InData)) Then
+                    i = 0
                     Exit Do
                 End If
 
@@ -305,6 +307,7 @@ Partial Public Class frmMain
             End If
 
             If Not SendCommPort(SetPacket_DevMes(0, 1, &HE0, Command, 0, 0, InData.Length, InData)) Then
+                i = 0
                 Exit Do
             End If
 

@@ -69,7 +69,7 @@ Partial Public Class frmMain
             If CommPort.IsOpen = False Then Call CommPort.Open()
         Catch ex As Exception
             lbl_Status_Message.Text = ex.Message
-            Exit Sub
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         Main_Timer.Enabled = True
 
@@ -556,7 +556,7 @@ Partial Public Class frmMain
             Dim encrypted_buf() As Byte
             encrypted_buf = DirectCast(TripleDESEncrypt(buffer), Byte())
 
-            My.Computer.FileSystem.WriteAllBytes(file.FileName.Replace(".enc", ".tds"), encrypted_buf, False)
+            My.Computer.FileSystem.WriteAllBytes(IO.Path.ChangeExtension(file.FileName, ".tds"), encrypted_buf, False)
             Return True
 
         End If

@@ -467,7 +467,7 @@ Partial Public Class frmMain
                     If (Val(resp) >= 1) And (Val(resp) <= 4) Then
                         Settings.Safe_Count = Val(resp)
                         ' No padding here, since the count is always a single digit.
-                        txt_SafeCount.Text = Val(resp).ToString()
+                        txt_SafeCount.Text = Settings.Safe_Count.ToString()
                         txt_SafeCount.BackColor = System.Drawing.Color.LightPink
                         cmd_Validation.Visible = True
                     End If

@@ -66,9 +66,10 @@ Module modMain
             Application.Exit()
 
         Catch ex As Exception
-            ' This is written only if the form exists and SystemLog is on; otherwise the error is
-            ' not shown anywhere.
+            ' The log line is written only if the form exists and SystemLog is on; the box always
+            ' shows the error.
             LoggerWrite(Color.Red, "Program Error:", ex.Message)
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
             If Not IsNothing(mvarMainForm) Then
                 mvarMainForm.Dispose()
@@ -253,10 +254,12 @@ Module modMain
             While myreader.Peek >= 0
                 temp = myreader.ReadLine.Split(",")
 
-                ' The second dimension follows the current line, so every row takes the field
-                ' count of the latest line. Text after the last comma is not stored: "a,b,c" keeps
+                ' The second dimension grows to the longest line so far, so a shorter line (a blank
+                ' one too) drops no fields. Text after the last comma is not stored: "a,b,c" keeps
                 ' "a" and "b".
-                ReDim Preserve buffer(0 To lines, 0 To (temp.GetUpperBound(0) - 1))
+                If IsNothing(buffer) OrElse temp.GetUpperBound(0) - 1 > buffer.GetUpperBound(1) Then
+                    ReDim Preserve buffer(0 To lines, 0 To (temp.GetUpperBound(0) - 1))
+                End If
                 For i As Integer = 0 To temp.GetUpperBound(0) - 1
 
                     buffer(items, i) = temp(i)
@@ -320,7 +323,9 @@ Module modMain
             While myreader.Peek >= 0
                 temp = myreader.ReadLine.Split(",")
 
-                ReDim Preserve buffer(0 To lines, 0 To (temp.GetUpperBound(0) - 1))
+                If IsNothing(buffer) OrElse temp.GetUpperBound(0) - 1 > buffer.GetUpperBound(1) Then
+                    ReDim Preserve buffer(0 To lines, 0 To (temp.GetUpperBound(0) - 1))
+                End If
                 For i As Integer = 0 To temp.GetUpperBound(0) - 1
 
                     buffer(items, i) = temp(i)
@@ -385,7 +390,9 @@ Module modMain
             While myreader.Peek >= 0
                 temp = myreader.ReadLine.Split(",")
 
-                ReDim Preserve buffer(0 To lines, 0 To (temp.GetUpperBound(0) - 1))
+                If IsNothing(buffer) OrElse temp.GetUpperBound(0) - 1 > buffer.GetUpperBound(1) Then
+                    ReDim Preserve buffer(0 To lines, 0 To (temp.GetUpperBound(0) - 1))
+                End If
                 For i As Integer = 0 To temp.GetUpperBound(0) - 1
 
                     buffer(items, i) = temp(i)

@@ -85,7 +85,7 @@ Module modStr
 {"61", "General settings", "Parametres généraux", "Általános beállítások", "General settings"}, _
 {"62", "The value may", "La valeur peut etre", "Ez az érték", "The value may"}, _
 {"63", "and", "et", "és", "and"}, _
-{"64", "between!", "entre!", "között lehet!", "General settings"}, _
+{"64", "between!", "entre!", "között lehet!", "between!"}, _
 {"65", "Validation", "Validation", "Érvényesítés", "Validation"}, _
 {"66", "Writing settings ...", "Ecriture des parametres ...", "Beállítások irása ...", "Writing settings ..."}, _
 {"67", "Restore factory settings ...", "Rétablir les parametres d'usine...", "Gyári beállítások visszaállítása...", "Restore factory settings ..."}, _
@@ -179,7 +179,7 @@ Module modStr
 {"43", "Power return", "Retour du courant", "Hálózati feszültség visszatért", "Power return"}, _
 {"44", "Code change", "Changement du code", "Kód csere", "Code change"}, _
 {"45", "Invalid start password", "Mot de start passe incorrect", "Érvénytelen inditó jelszó", "Invalid start password"}, _
-{"46", "PC Exit", "PC connect missing", "PC kilépett", "PC Exit"}, _
+{"46", "PC Exit", "Sortie du PC", "PC kilépett", "PC Exit"}, _
 {"47", "PC connect missing", "PC connect missing", "PC kapcsolat megszünt", "PC connect missing"} _
 }
 
