@@ -26,6 +26,15 @@ Public Class EventLogTests
     End Sub
 
     <Fact>
+    Public Sub J17_a_port_that_closes_or_fails_during_the_read_leaves_the_tab_usable()
+        session.UnplugDuring(form.tab_safelog, 24, form.cmd_read_SafeLogg)
+        session.OnADeadPort(form.tab_safelog, Sub()
+                                                  Harness.Click(form.cmd_read_SafeLogg)
+                                                  Assert.Equal("No Answer!", form.lbl_Status_Message.Text)
+                                              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub J19_reset_empties_the_log_and_total_reset_restores_the_factory_state()
         Harness.Answer(DialogResult.Yes)
         Harness.Click(form.btn_Record_Reset)

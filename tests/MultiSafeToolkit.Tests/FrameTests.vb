@@ -111,6 +111,15 @@ Public Class FrameTests
     End Sub
 
     <Fact>
+    Public Sub A_time_with_summer_time_asked_gains_an_hour_until_02_00_on_the_last_Sunday_of_October()
+        Dim seconds As Func(Of Date, Long) = Function(d) CLng((d - New Date(1970, 1, 1)).TotalSeconds)
+        Dim summer As frmMain.timedate = form.claSecondsToDate(seconds(New Date(2017, 10, 29, 0, 30, 0)), True)
+        Assert.Equal({29L, 1L, 30L}, {summer.day, summer.hour, summer.minute})
+        Dim winter As frmMain.timedate = form.claSecondsToDate(seconds(New Date(2017, 10, 29, 2, 30, 0)), True)
+        Assert.Equal({29L, 2L, 30L}, {winter.day, winter.hour, winter.minute})
+    End Sub
+
+    <Fact>
     Public Sub J24_a_tds_made_from_an_enc_file_is_accepted_and_a_changed_one_refused()
         Dim enc_file As String = Harness.NewFile("firmware.enc")
         File.WriteAllText(enc_file, String.Concat(Enumerable.Range(0, 256).Select(Function(i) (i Mod 256).ToString("X2"))))
@@ -127,5 +136,13 @@ Public Class FrameTests
         File.WriteAllBytes(tds_file, tds)
         Harness.Answer(tds_file)
         Assert.Null(form.Convert_encFile_binDataField())
+
+        ' A hex file of another name gets its .tds beside it and stays as it was.
+        Dim hex_file As String = Harness.NewFile("firmware.hex")
+        File.WriteAllText(hex_file, "00FF")
+        Harness.Answer(hex_file)
+        Assert.True(form.Make_TDS_File())
+        Assert.Equal("00FF", File.ReadAllText(hex_file))
+        Assert.True(File.Exists(Path.ChangeExtension(hex_file, ".tds")))
     End Sub
 End Class

@@ -22,6 +22,15 @@ Public Class StandIn
         controller.StandardOutput.ReadLine()
     End Sub
 
+    ''' <summary>Stops the stand-in, so that what the program sends waits unanswered in the pty.</summary>
+    Public Sub Pause()
+        Process.Start("kill", "-STOP " & controller.Id).WaitForExit()
+    End Sub
+
+    Public Sub [Resume]()
+        Process.Start("kill", "-CONT " & controller.Id).WaitForExit()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         controller.Kill()
         ' SIGTERM, so that socat removes its links.
@@ -42,6 +51,8 @@ Public Class Session
     Public Sub New()
         AppSettings.CommPort = Controller.PortName
         AppSettings.InitTime = 1
+        ' One try a command: a reply is taken at its first answer.
+        AppSettings.ActionRepeatNumber = 1
         LanguageString = DefLanguageString
         LogString = DefLogString
         Form = New frmMain
@@ -50,12 +61,12 @@ Public Class Session
         Harness.WaitFor(Function() Form.lbl_Version.Text <> "", 30)
     End Sub
 
-    ''' <summary>Logs in with the factory code of user 1 (Enter in the password box).</summary>
+    ''' <summary>Logs in with the factory code of user 1 (Enter in the password box), and waits until the code went out.</summary>
     Public Sub Login(Optional ByVal code As String = "1234")
         Form.TabControl1.SelectedTab = Form.tab_opration
         Form.txt_Password.Text = code
         Harness.Call(Form, "txt_Password_KeyDown", Form.txt_Password, New KeyEventArgs(Keys.Enter))
-        Harness.WaitFor(Function() Form.lbl_UserId.Text <> "", 20)
+        Harness.WaitFor(Function() Form.lbl_UserId.Text <> "" And Not CBool(Harness.Field(Form, "Rq_Send_Password_Flag")), 20)
     End Sub
 
     ''' <summary>Refreshes the status, reads the event log into its grid and returns its rows.</summary>
@@ -69,6 +80,50 @@ Public Class Session
     Public Function LastEvent() As String
         Return ReadLog().Last()(3)
     End Function
+
+    Public Sub ChoosePort(ByVal port_name As String)
+        Harness.Call(Form, "Menu_CommPort_DropDownOpening", Form.Menu_CommPort, EventArgs.Empty)
+        Form.cmb_CommPort.SelectedItem = port_name
+    End Sub
+
+    ''' <summary>
+    ''' Clicks button on tab, the port closing (a pulled adapter) once the status bar shows the
+    ''' text status; then sees the window usable, opens the port again and reads the status.
+    ''' </summary>
+    Public Sub UnplugDuring(ByVal tab As TabPage, ByVal status As Integer, ByVal button As Object, ByVal ParamArray answers() As Object)
+        Form.TabControl1.SelectedTab = tab
+        Harness.WhenTrue(Function() Form.lbl_Status_Message.Text = LanguageString(status, Form.LCID_), AddressOf Form.CommPort.Close)
+        Harness.Answer(answers)
+        Harness.Click(button)
+        Assert.False(Form.CommPort.IsOpen)
+        Assert.True(Form.TabControl1.Enabled)
+        Assert.False(Form.ToolStripProgressBar1.Visible)
+        Form.CommPort.Open()
+        Harness.WaitFor(Function() Form.CommPort_Free_Flag, 20)
+        Harness.Click(Form.Menu_Refresh)
+    End Sub
+
+    ''' <summary>
+    ''' Runs a step on tab with the program's port on a pty whose far end is gone, so that every
+    ''' send fails. The no-answer box that this brings is answered Yes, with the port then closed;
+    ''' then the stand-in's port is chosen again and the status read.
+    ''' </summary>
+    Public Sub OnADeadPort(ByVal tab As TabPage, ByVal [step] As Action)
+        Form.TabControl1.SelectedTab = tab
+        Dim gone As New StandIn
+        ChoosePort(gone.PortName)
+        gone.Dispose()
+        Harness.WhenTrue(Function() Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso Not TypeOf f Is frmMain),
+                         Sub()
+                             Form.CommPort.Close()
+                             Harness.Answer(DialogResult.Yes)
+                         End Sub)
+        [step]()
+        Harness.WaitFor(Function() Not Form.CommPort.IsOpen, 20)
+        ChoosePort(Controller.PortName)
+        Harness.WaitFor(Function() Form.CommPort_Free_Flag, 20)
+        Harness.Click(Form.Menu_Refresh)
+    End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Form.Main_Timer.Stop()
@@ -120,6 +175,17 @@ Public Module Harness
     Public Function Field(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(target)
     End Function
+
+    ''' <summary>Runs action once condition holds, checked on a timer while the program works.</summary>
+    Public Sub WhenTrue(ByVal condition As Func(Of Boolean), ByVal action As Action)
+        Dim check As New Timer With {.Interval = 20}
+        AddHandler check.Tick, Sub()
+                                   If Not condition() Then Return
+                                   check.Stop()
+                                   action()
+                               End Sub
+        check.Start()
+    End Sub
 
     Public Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal seconds As Integer)
         Dim watch As Stopwatch = Stopwatch.StartNew()

@@ -22,6 +22,30 @@ Public Class SafeOperationsTests
         Assert.Contains("Invalid code!", Harness.LastDialogText)
         Assert.Equal("Invalid password", session.LastEvent())
         Assert.False(form.N_Ack_Flag)
+
+        ' A try that goes unanswered is sent again, code and all: the controller takes both.
+        AppSettings.ActionRepeatNumber = 3
+        Try
+            form.TabControl1.SelectedTab = form.tab_opration
+            form.txt_Password.Text = "1234"
+            Harness.Click(form.cmd_Password)
+            session.Controller.Pause()
+            Dim sent As Stopwatch = Nothing
+            Dim resumed As Boolean = False
+            Harness.WhenTrue(Function()
+                                 If sent Is Nothing AndAlso Not CBool(Harness.Field(form, "Rq_Send_Password_Flag")) Then sent = Stopwatch.StartNew()
+                                 Return sent IsNot Nothing AndAlso sent.ElapsedMilliseconds > 2500
+                             End Function,
+                             Sub()
+                                 session.Controller.Resume()
+                                 resumed = True
+                             End Sub)
+            WaitFor(Function() resumed And form.CommPort_Free_Flag)
+        Finally
+            AppSettings.ActionRepeatNumber = 1
+        End Try
+        Dim rows As List(Of String()) = session.ReadLog()
+        Assert.Equal({"Change user from PC", "Change user from PC"}, rows.Skip(rows.Count - 2).Select(Function(r) r(3)).ToArray())
     End Sub
 
     <Fact>
@@ -50,6 +74,13 @@ Public Class SafeOperationsTests
     End Sub
 
     <Fact>
+    Public Sub J4_an_open_whose_send_fails_asks_whether_to_go_on()
+        session.OnADeadPort(form.tab_opration, Sub() Harness.Click(form.cmd_Open1))
+        Assert.Equal(0, Harness.Unanswered)
+        Assert.Equal(0, CInt(Harness.Field(form, "RqSafeCommand_Flags")))
+    End Sub
+
+    <Fact>
     Public Sub J7_the_inactivity_time_logs_the_user_out()
         form.TabControl1.SelectedTab = form.tab_opration
         form.cmb_ProgramTimeout.SelectedIndex = 1
@@ -68,5 +99,11 @@ Public Class SafeOperationsTests
     Public Sub J8_closing_the_window_tells_the_controller_the_pc_left()
         Harness.Call(form, "OnFormClosing", New FormClosingEventArgs(CloseReason.UserClosing, False))
         Assert.Equal("PC Exit", session.LastEvent())
+        form.cmb_Language.SelectedIndex = 1
+        Try
+            Assert.Equal("Sortie du PC", session.LastEvent())
+        Finally
+            form.cmb_Language.SelectedIndex = 0
+        End Try
     End Sub
 End Class

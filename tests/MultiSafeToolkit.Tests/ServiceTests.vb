@@ -33,5 +33,10 @@ Public Class ServiceTests
         Assert.Equal("Invalid code!", languages(87, 1))
         Assert.Equal("PC Exit", events(46, 1))
         Assert.Equal(DefLanguageString.GetUpperBound(1), languages.GetUpperBound(1))
+
+        ' A table written by hand, with a blank last line, keeps its fields.
+        Dim by_hand As String = Harness.NewFile("LngStr.res")
+        File.WriteAllText(by_hand, " *** MultiSafeToolkit Language String Table *** " & vbCrLf & "0,English,Anglais,Angol,English," & vbCrLf & vbCrLf)
+        Assert.Equal("Angol", GetResLngStrFile(by_hand)(0, 3))
     End Sub
 End Class

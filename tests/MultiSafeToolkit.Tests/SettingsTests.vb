@@ -14,11 +14,12 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub J9_settings_read_from_the_controller_show_in_the_fields()
-        Dim xml_file As String = Harness.NewFile("one_delay.xml")
-        File.WriteAllText(xml_file, "<MultiSafeSettings>" & vbLf & "<Safe1_OpenDelay>20</Safe1_OpenDelay>" & vbLf & "</MultiSafeSettings>")
+        Dim xml_file As String = Harness.NewFile("two_delays.xml")
+        ' Elements with no whitespace between them.
+        File.WriteAllText(xml_file, "<MultiSafeSettings><Safe1_OpenDelay>20</Safe1_OpenDelay><Safe2_OpenDelay>30</Safe2_OpenDelay></MultiSafeSettings>")
         Harness.Answer(xml_file)
         Harness.Click(form.cmd_settings_load)
-        Assert.Equal("020", form.txt_SafeOpenDelay0.Text)
+        Assert.Equal({"020", "030"}, {form.txt_SafeOpenDelay0.Text, form.txt_SafeOpenDelay1.Text})
         Harness.Click(form.cmd_settings_read)
         Assert.True(form.cmd_settings_load.Visible)
         Assert.Equal(SystemColors.Window, form.txt_SafeOpenDelay0.BackColor)
@@ -110,6 +111,35 @@ Public Class SettingsTests
         Harness.Click(form.cmd_FirmWareDownLoad)
         Assert.Equal("FirmWare changed", session.LastEvent())
         Assert.StartsWith("MultiSafe fw ", form.lbl_Version.Text)
+    End Sub
+
+    <Fact>
+    Public Sub J14_a_port_that_closes_during_the_download_or_its_check_leaves_it_usable()
+        Dim enc_file As String = Harness.NewFile("unplugged.enc")
+        File.WriteAllText(enc_file, String.Concat(Enumerable.Range(0, 512).Select(Function(i) (i Mod 256).ToString("X2"))))
+        Harness.Answer(enc_file)
+        Assert.True(form.Make_TDS_File())
+        Dim tds_file As String = Path.ChangeExtension(enc_file, ".tds")
+        ' "Download FirmWare ...", then "Verify FirmWare ...".
+        For Each status As Integer In {70, 71}
+            session.UnplugDuring(form.tab_settings, status, form.cmd_FirmWareDownLoad, DialogResult.Yes, tds_file)
+            Assert.True(form.cmd_FirmWareDownLoad.Enabled)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub J13_J16_a_send_that_fails_is_shown_as_no_answer()
+        session.OnADeadPort(form.tab_settings, Sub()
+                                                   Harness.Click(form.cmd_SetTime)
+                                                   Assert.Equal("No Answer!", form.lbl_Status_Message.Text)
+                                               End Sub)
+        session.OnADeadPort(form.tab_settings, Sub()
+                                                   Harness.Click(form.cmd_Codes)
+                                                   form.cmb_Select_User.SelectedIndex = 0
+                                                   Harness.Click(form.chk_Selected_Rights_A)
+                                                   Harness.Click(form.cmd_Rights_Validation)
+                                                   Assert.Equal("No Answer!", form.lbl_Status_Message.Text)
+                                               End Sub)
     End Sub
 
     <Fact>

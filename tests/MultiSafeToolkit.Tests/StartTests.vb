@@ -15,24 +15,29 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub J0_main_with_a_bad_LngStr_res_still_opens_the_window_with_the_built_in_captions()
+    Public Sub J0_main_with_bad_LngStr_and_LogStr_res_still_opens_the_window_with_the_built_in_tables()
         File.WriteAllText("LngStr.res", "no table here" & vbCrLf & "0,Angol,")
+        File.WriteAllText("LogStr.res", "no table here" & vbCrLf & "0,Nincs,")
         AppSettings.CommPort = "none"
         Dim program As New Threading.Thread(AddressOf modMain.main) With {.IsBackground = True}
         program.SetApartmentState(Threading.ApartmentState.STA)
         Try
             program.Start()
-            Harness.WaitFor(Function() Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible And Not TypeOf f Is frmMain), 20)
-            Dim box As Form = Application.OpenForms.Cast(Of Form)().First(Function(f) Not TypeOf f Is frmMain)
-            box.Invoke(Sub() box.DialogResult = DialogResult.OK)
-            Harness.WaitFor(Function() Application.OpenForms.OfType(Of frmMain)().Any(Function(f) f IsNot session.Form AndAlso f.Visible), 20)
+            ' The two tables' boxes, then the box of the port that can't be opened.
+            Harness.WaitFor(Function()
+                                Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible And Not TypeOf f Is frmMain)
+                                If box IsNot Nothing Then box.Invoke(Sub() box.DialogResult = DialogResult.OK)
+                                Return Application.OpenForms.OfType(Of frmMain)().Any(Function(f) f IsNot session.Form AndAlso f.Visible)
+                            End Function, 30)
             Dim started As frmMain = Application.OpenForms.OfType(Of frmMain)().First(Function(f) f IsNot session.Form)
             Assert.Equal("Safe operations", CStr(started.Invoke(Function() started.tab_opration.Text)))
             Assert.Equal("Delayed open", CStr(started.Invoke(Function() started.cmd_Open1.Text)))
+            Assert.Equal("PC Exit", LogString(46, 1))
             ' main ends the process once its window closes, so its thread is parked for good.
             started.BeginInvoke(Sub() Threading.Thread.Sleep(Threading.Timeout.Infinite))
         Finally
             File.Delete("LngStr.res")
+            File.Delete("LogStr.res")
             AppSettings.CommPort = session.Controller.PortName
             Harness.SetMainForm(session.Form)
         End Try
@@ -47,6 +52,40 @@ Public Class StartTests
         Assert.Equal(session.Controller.PortName, form.CommPort.PortName)
         AppSettings.Reload()
         Assert.Equal(session.Controller.PortName, AppSettings.CommPort)
+    End Sub
+
+    <Fact>
+    Public Sub J1_a_window_started_on_a_port_that_cannot_open_reads_the_status_once_a_port_is_chosen()
+        Using controller As New StandIn
+            AppSettings.CommPort = "/dev/ttySMSmissing"
+            Harness.Answer(DialogResult.OK)
+            Dim started As New frmMain
+            Try
+                started.Show()
+                Assert.Equal(0, Harness.Unanswered)
+                Harness.Call(started, "Menu_CommPort_DropDownOpening", started.Menu_CommPort, EventArgs.Empty)
+                started.cmb_CommPort.SelectedItem = controller.PortName
+                Harness.Click(started.Menu_Refresh)
+                Assert.Equal("MultiSafe stand-in fw 1.00", started.lbl_Version.Text)
+                Assert.Equal("010", started.txt_SafeOpenDelay0.Text)
+                Assert.Equal(16, started.cmb_Select_User.Items.Count)
+            Finally
+                started.Main_Timer.Stop()
+                started.GetConnect_Timer.Stop()
+                started.CommPort.Close()
+                started.Dispose()
+                AppSettings.CommPort = session.Controller.PortName
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J0_a_status_read_on_a_port_that_closes_or_fails_asks_whether_to_go_on()
+        session.UnplugDuring(form.tab_opration, 33, form.Menu_Refresh, DialogResult.Yes)
+        Assert.Equal(0, Harness.Unanswered)
+        session.OnADeadPort(form.tab_opration, Sub() Harness.Click(form.Menu_Refresh))
+        Assert.Equal(0, Harness.Unanswered)
+        Assert.Equal("MultiSafe stand-in fw 1.00", form.lbl_Version.Text)
     End Sub
 
     <Fact>
