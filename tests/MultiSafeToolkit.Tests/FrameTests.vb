@@ -121,11 +121,7 @@ Public Class FrameTests
 
     <Fact>
     Public Sub J24_a_tds_made_from_an_enc_file_is_accepted_and_a_changed_one_refused()
-        Dim enc_file As String = Harness.NewFile("firmware.enc")
-        File.WriteAllText(enc_file, String.Concat(Enumerable.Range(0, 256).Select(Function(i) (i Mod 256).ToString("X2"))))
-        Harness.Answer(enc_file)
-        Assert.True(form.Make_TDS_File())
-        Dim tds_file As String = Path.ChangeExtension(enc_file, ".tds")
+        Dim tds_file As String = session.MakeTds("firmware.enc", 256)
         Harness.Answer(tds_file)
         Dim data() As Byte = form.Convert_encFile_binDataField()
         Assert.Equal(256, data.Length)

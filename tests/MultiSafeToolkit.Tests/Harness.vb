@@ -81,6 +81,18 @@ Public Class Session
         Return ReadLog().Last()(3)
     End Function
 
+    ''' <summary>
+    ''' Makes a .tds with Make_TDS_File from an .enc file of byte_count bytes (0, 1, 2, ... as hex
+    ''' text) and returns its path.
+    ''' </summary>
+    Public Function MakeTds(ByVal enc_name As String, ByVal byte_count As Integer) As String
+        Dim enc_file As String = Harness.NewFile(enc_name)
+        File.WriteAllText(enc_file, String.Concat(Enumerable.Range(0, byte_count).Select(Function(i) (i Mod 256).ToString("X2"))))
+        Harness.Answer(enc_file)
+        Assert.True(Form.Make_TDS_File())
+        Return Path.ChangeExtension(enc_file, ".tds")
+    End Function
+
     Public Sub ChoosePort(ByVal port_name As String)
         Harness.Call(Form, "Menu_CommPort_DropDownOpening", Form.Menu_CommPort, EventArgs.Empty)
         Form.cmb_CommPort.SelectedItem = port_name

@@ -103,11 +103,7 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub J14_a_firmware_file_is_written_checked_and_taken()
-        Dim enc_file As String = Harness.NewFile("update.enc")
-        File.WriteAllText(enc_file, String.Concat(Enumerable.Range(0, 512).Select(Function(i) ((i * 7) Mod 256).ToString("X2"))))
-        Harness.Answer(enc_file)
-        Assert.True(form.Make_TDS_File())
-        Harness.Answer(DialogResult.Yes, Path.ChangeExtension(enc_file, ".tds"))
+        Harness.Answer(DialogResult.Yes, session.MakeTds("update.enc", 512))
         Harness.Click(form.cmd_FirmWareDownLoad)
         Assert.Equal("FirmWare changed", session.LastEvent())
         Assert.StartsWith("MultiSafe fw ", form.lbl_Version.Text)
@@ -115,11 +111,7 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub J14_a_port_that_closes_during_the_download_or_its_check_leaves_it_usable()
-        Dim enc_file As String = Harness.NewFile("unplugged.enc")
-        File.WriteAllText(enc_file, String.Concat(Enumerable.Range(0, 512).Select(Function(i) (i Mod 256).ToString("X2"))))
-        Harness.Answer(enc_file)
-        Assert.True(form.Make_TDS_File())
-        Dim tds_file As String = Path.ChangeExtension(enc_file, ".tds")
+        Dim tds_file As String = session.MakeTds("unplugged.enc", 512)
         ' "Download FirmWare ...", then "Verify FirmWare ...".
         For Each status As Integer In {70, 71}
             session.UnplugDuring(form.tab_settings, status, form.cmd_FirmWareDownLoad, DialogResult.Yes, tds_file)

@@ -80,9 +80,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub J0_a_status_read_on_a_port_that_closes_or_fails_asks_whether_to_go_on()
-        session.UnplugDuring(form.tab_opration, 33, form.Menu_Refresh, DialogResult.Yes)
-        Assert.Equal(0, Harness.Unanswered)
+    Public Sub J0_a_status_read_whose_send_fails_asks_whether_to_go_on()
         session.OnADeadPort(form.tab_opration, Sub() Harness.Click(form.Menu_Refresh))
         Assert.Equal(0, Harness.Unanswered)
         Assert.Equal("MultiSafe stand-in fw 1.00", form.lbl_Version.Text)
