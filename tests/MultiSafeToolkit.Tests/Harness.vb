@@ -93,11 +93,6 @@ Public Class Session
         Return Path.ChangeExtension(enc_file, ".tds")
     End Function
 
-    Public Sub ChoosePort(ByVal port_name As String)
-        Harness.Call(Form, "Menu_CommPort_DropDownOpening", Form.Menu_CommPort, EventArgs.Empty)
-        Form.cmb_CommPort.SelectedItem = port_name
-    End Sub
-
     ''' <summary>
     ''' Clicks button on tab, the port closing (a pulled adapter) once the status bar shows the
     ''' text status; then sees the window usable, opens the port again and reads the status.
@@ -123,7 +118,7 @@ Public Class Session
     Public Sub OnADeadPort(ByVal tab As TabPage, ByVal [step] As Action)
         Form.TabControl1.SelectedTab = tab
         Dim gone As New StandIn
-        ChoosePort(gone.PortName)
+        Harness.ChoosePort(Form, gone.PortName)
         gone.Dispose()
         Harness.WhenTrue(Function() Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso Not TypeOf f Is frmMain),
                          Sub()
@@ -132,7 +127,7 @@ Public Class Session
                          End Sub)
         [step]()
         Harness.WaitFor(Function() Not Form.CommPort.IsOpen, 20)
-        ChoosePort(Controller.PortName)
+        Harness.ChoosePort(Form, Controller.PortName)
         Harness.WaitFor(Function() Form.CommPort_Free_Flag, 20)
         Harness.Click(Form.Menu_Refresh)
     End Sub
@@ -187,6 +182,12 @@ Public Module Harness
     Public Function Field(ByVal target As Object, ByVal name As String) As Object
         Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(target)
     End Function
+
+    ''' <summary>Chooses a port in the status bar's CommPort menu.</summary>
+    Public Sub ChoosePort(ByVal form As frmMain, ByVal port_name As String)
+        [Call](form, "Menu_CommPort_DropDownOpening", form.Menu_CommPort, EventArgs.Empty)
+        form.cmb_CommPort.SelectedItem = port_name
+    End Sub
 
     ''' <summary>Runs action once condition holds, checked on a timer while the program works.</summary>
     Public Sub WhenTrue(ByVal condition As Func(Of Boolean), ByVal action As Action)

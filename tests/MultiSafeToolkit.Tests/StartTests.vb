@@ -46,8 +46,7 @@ Public Class StartTests
     <Fact>
     Public Sub J1_choosing_the_port_opens_it_and_saves_the_setting()
         AppSettings.CommPort = "COM1"
-        Harness.Call(form, "Menu_CommPort_DropDownOpening", form.Menu_CommPort, EventArgs.Empty)
-        form.cmb_CommPort.SelectedItem = session.Controller.PortName
+        Harness.ChoosePort(form, session.Controller.PortName)
         Assert.True(form.CommPort.IsOpen)
         Assert.Equal(session.Controller.PortName, form.CommPort.PortName)
         AppSettings.Reload()
@@ -63,8 +62,7 @@ Public Class StartTests
             Try
                 started.Show()
                 Assert.Equal(0, Harness.Unanswered)
-                Harness.Call(started, "Menu_CommPort_DropDownOpening", started.Menu_CommPort, EventArgs.Empty)
-                started.cmb_CommPort.SelectedItem = controller.PortName
+                Harness.ChoosePort(started, controller.PortName)
                 Harness.Click(started.Menu_Refresh)
                 Assert.Equal("MultiSafe stand-in fw 1.00", started.lbl_Version.Text)
                 Assert.Equal("010", started.txt_SafeOpenDelay0.Text)
