@@ -248,7 +248,7 @@ Partial Public Class frmMain
 
         Dim EncryptedData(pointer - 4) As Byte
         System.Buffer.BlockCopy(rawData, 3, EncryptedData, 0, pointer - 3)
-        EncryptedData = DirectCast(WelberelEncrypt(EncryptedData), Byte())
+        EncryptedData = DirectCast(DESEncrypt(EncryptedData), Byte())
         System.Buffer.BlockCopy(EncryptedData, 0, rawData, 3, pointer - 3)
 
 
@@ -347,7 +347,7 @@ Partial Public Class frmMain
         If CRC16 = 0 Then
             Dim decryptData(point - 1 - 3) As Byte
             System.Buffer.BlockCopy(data, 1, decryptData, 0, decryptData.Length)
-            decryptData = DirectCast(WelberelDecrypt(decryptData), Byte())
+            decryptData = DirectCast(DESDecrypt(decryptData), Byte())
             System.Buffer.BlockCopy(decryptData, 0, data, 1, decryptData.Length)
             PacketPointer = data(4) + (data(3) * 256)
             If PacketPointer <> ack_id Then Return False
@@ -387,8 +387,7 @@ Partial Public Class frmMain
         tdes.KeySize = 128
         tdes.Mode = CipherMode.CBC
         tdes.Padding = PaddingMode.PKCS7
-        Dim cipherBytes() As Byte = tdes.CreateDecryptor(KEY, IV).TransformFinalBlock(cipher, 0, cipher.Length)
-        Return cipherBytes
+        Return tdes.CreateDecryptor(KEY, IV).TransformFinalBlock(cipher, 0, cipher.Length)
     End Function
 
 
@@ -407,11 +406,10 @@ Partial Public Class frmMain
         tdes.KeySize = 128
         tdes.Mode = CipherMode.CBC
         tdes.Padding = PaddingMode.PKCS7
-        Dim cipherBytes() As Byte = tdes.CreateEncryptor(KEY, IV).TransformFinalBlock(inputblock, 0, inputblock.Length)
-        Return cipherBytes
+        Return tdes.CreateEncryptor(KEY, IV).TransformFinalBlock(inputblock, 0, inputblock.Length)
     End Function
 
-    Public Function WelberelDecrypt(ByVal cipher() As Byte)
+    Public Function DESDecrypt(ByVal cipher() As Byte)
         Dim KEY(7) As Byte
         KEY(0) = &H57 : KEY(1) = &HA3 : KEY(2) = &H1D : KEY(3) = &H6B
         KEY(4) = &HC8 : KEY(5) = &H34 : KEY(6) = &HF2 : KEY(7) = &H8E
@@ -420,15 +418,14 @@ Partial Public Class frmMain
         IV(0) = &H0 : IV(1) = &H0 : IV(2) = &H0 : IV(3) = &H0
         IV(4) = &H0 : IV(5) = &H0 : IV(6) = &H0 : IV(7) = &H0
 
-        Dim tdes As New DESCryptoServiceProvider
-        tdes.Mode = CipherMode.CBC
-        tdes.Padding = PaddingMode.None
+        Dim des As New DESCryptoServiceProvider
+        des.Mode = CipherMode.CBC
+        des.Padding = PaddingMode.None
 
-        Dim cipherBytes() As Byte = tdes.CreateDecryptor(KEY, IV).TransformFinalBlock(cipher, 0, cipher.Length)
-        Return cipherBytes
+        Return des.CreateDecryptor(KEY, IV).TransformFinalBlock(cipher, 0, cipher.Length)
     End Function
 
-    Public Function WelberelEncrypt(ByVal inputblock() As Byte)
+    Public Function DESEncrypt(ByVal inputblock() As Byte)
 
         Dim KEY(7) As Byte
         KEY(0) = &H57 : KEY(1) = &HA3 : KEY(2) = &H1D : KEY(3) = &H6B
@@ -438,11 +435,10 @@ Partial Public Class frmMain
         IV(0) = &H0 : IV(1) = &H0 : IV(2) = &H0 : IV(3) = &H0
         IV(4) = &H0 : IV(5) = &H0 : IV(6) = &H0 : IV(7) = &H0
 
-        Dim tdes As New DESCryptoServiceProvider
-        tdes.Mode = CipherMode.CBC
-        tdes.Padding = PaddingMode.None
-        Dim cipherBytes() As Byte = tdes.CreateEncryptor(KEY, IV).TransformFinalBlock(inputblock, 0, inputblock.Length)
-        Return cipherBytes
+        Dim des As New DESCryptoServiceProvider
+        des.Mode = CipherMode.CBC
+        des.Padding = PaddingMode.None
+        Return des.CreateEncryptor(KEY, IV).TransformFinalBlock(inputblock, 0, inputblock.Length)
 
     End Function
 
