@@ -267,7 +267,7 @@ Partial Class frmMain
         Me.tab_service.Controls.Add(Me.cmd_UpdateFirmWare)
         Me.tab_service.Controls.Add(Me.cmd_Send_Reset)
         Me.tab_service.Controls.Add(Me.cmd_make_tds)
-        Me.tab_service.Location = New System.Drawing.Point(4, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.tab_service.Location = New System.Drawing.Point(4, 22)
         Me.tab_service.Name = "tab_service"
         Me.tab_service.Size = New System.Drawing.Size(429, 398)
         Me.tab_service.TabIndex = 4
@@ -282,17 +282,17 @@ Partial Class frmMain
         Me.cmd_G_Reset.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.cmd_G_Reset.Location = New System.Drawing.Point(297, 257)
         Me.cmd_G_Reset.Name = "cmd_G_Reset"
-        Me.cmd_G_Reset.Size = New System.Drawing.Size(110, CMD_SET_CODE)
-        Me.cmd_G_Reset.TabIndex = CMD_PC_EXIT
+        Me.cmd_G_Reset.Size = New System.Drawing.Size(110, 25)
+        Me.cmd_G_Reset.TabIndex = 28
         Me.cmd_G_Reset.Text = "Send G Reset"
         Me.cmd_G_Reset.UseVisualStyleBackColor = False
         '
         'cmd_Save_ResStr
         '
-        Me.cmd_Save_ResStr.Location = New System.Drawing.Point(297, SOF_)
+        Me.cmd_Save_ResStr.Location = New System.Drawing.Point(297, 170)
         Me.cmd_Save_ResStr.Name = "cmd_Save_ResStr"
-        Me.cmd_Save_ResStr.Size = New System.Drawing.Size(110, CMD_SET_CODE)
-        Me.cmd_Save_ResStr.TabIndex = CMD_SET_TIME
+        Me.cmd_Save_ResStr.Size = New System.Drawing.Size(110, 25)
+        Me.cmd_Save_ResStr.TabIndex = 27
         Me.cmd_Save_ResStr.Text = "Save ResStr"
         Me.cmd_Save_ResStr.UseVisualStyleBackColor = True
         '
@@ -300,8 +300,8 @@ Partial Class frmMain
         '
         Me.cmd_UpdateFirmWare.Location = New System.Drawing.Point(297, 305)
         Me.cmd_UpdateFirmWare.Name = "cmd_UpdateFirmWare"
-        Me.cmd_UpdateFirmWare.Size = New System.Drawing.Size(110, CMD_SET_CODE)
-        Me.cmd_UpdateFirmWare.TabIndex = CMD_SET_RIGHTS
+        Me.cmd_UpdateFirmWare.Size = New System.Drawing.Size(110, 25)
+        Me.cmd_UpdateFirmWare.TabIndex = 24
         Me.cmd_UpdateFirmWare.Text = "Update FirmWare"
         Me.cmd_UpdateFirmWare.UseVisualStyleBackColor = True
         '
@@ -313,8 +313,8 @@ Partial Class frmMain
         Me.cmd_Send_Reset.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.cmd_Send_Reset.Location = New System.Drawing.Point(297, 213)
         Me.cmd_Send_Reset.Name = "cmd_Send_Reset"
-        Me.cmd_Send_Reset.Size = New System.Drawing.Size(110, CMD_SET_CODE)
-        Me.cmd_Send_Reset.TabIndex = CMD_PC_CLEAR_OPEN_FLOW
+        Me.cmd_Send_Reset.Size = New System.Drawing.Size(110, 25)
+        Me.cmd_Send_Reset.TabIndex = 22
         Me.cmd_Send_Reset.Text = "Send Reset"
         Me.cmd_Send_Reset.UseVisualStyleBackColor = False
         '
@@ -322,8 +322,8 @@ Partial Class frmMain
         '
         Me.cmd_make_tds.Location = New System.Drawing.Point(297, 346)
         Me.cmd_make_tds.Name = "cmd_make_tds"
-        Me.cmd_make_tds.Size = New System.Drawing.Size(110, CMD_SET_CODE)
-        Me.cmd_make_tds.TabIndex = CMD_PC_SAFE_IMED_OPEN
+        Me.cmd_make_tds.Size = New System.Drawing.Size(110, 25)
+        Me.cmd_make_tds.TabIndex = 21
         Me.cmd_make_tds.Text = "Make .tds"
         Me.cmd_make_tds.UseVisualStyleBackColor = True
         '
@@ -338,7 +338,7 @@ Partial Class frmMain
         Me.tab_safelog.Controls.Add(Me.cmd_SaveLogg)
         Me.tab_safelog.Controls.Add(Me.cmd_read_SafeLogg)
         Me.tab_safelog.Controls.Add(Me.Grpbox_SafeLogg)
-        Me.tab_safelog.Location = New System.Drawing.Point(4, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.tab_safelog.Location = New System.Drawing.Point(4, 22)
         Me.tab_safelog.Name = "tab_safelog"
         Me.tab_safelog.Size = New System.Drawing.Size(429, 398)
         Me.tab_safelog.TabIndex = 3
@@ -361,9 +361,9 @@ Partial Class frmMain
         '
         Me.btn_Record_Reset.AutoEllipsis = True
         Me.btn_Record_Reset.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.btn_Record_Reset.Location = New System.Drawing.Point(7, CMD_READ_STR_PUFFER_PAGE)
+        Me.btn_Record_Reset.Location = New System.Drawing.Point(7, 12)
         Me.btn_Record_Reset.Name = "btn_Record_Reset"
-        Me.btn_Record_Reset.Size = New System.Drawing.Size(ACK_TIME, CMD_PC_SAFE_OPEN)
+        Me.btn_Record_Reset.Size = New System.Drawing.Size(50, 20)
         Me.btn_Record_Reset.TabIndex = 1
         Me.btn_Record_Reset.Text = "Reset"
         Me.btn_Record_Reset.UseVisualStyleBackColor = True
@@ -373,7 +373,7 @@ Partial Class frmMain
         Me.lbl_Records.ForeColor = System.Drawing.SystemColors.InfoText
         Me.lbl_Records.Location = New System.Drawing.Point(76, 16)
         Me.lbl_Records.Name = "lbl_Records"
-        Me.lbl_Records.Size = New System.Drawing.Size(38, CMD_RQ_RESET)
+        Me.lbl_Records.Size = New System.Drawing.Size(38, 13)
         Me.lbl_Records.TabIndex = 0
         Me.lbl_Records.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
@@ -385,7 +385,7 @@ Partial Class frmMain
         Me.grpbox_TotalRecords.Location = New System.Drawing.Point(5, 352)
         Me.grpbox_TotalRecords.Name = "grpbox_TotalRecords"
         Me.grpbox_TotalRecords.Size = New System.Drawing.Size(100, 34)
-        Me.grpbox_TotalRecords.TabIndex = CMD_PC_EXIT
+        Me.grpbox_TotalRecords.TabIndex = 28
         Me.grpbox_TotalRecords.TabStop = False
         Me.grpbox_TotalRecords.Text = "Total records"
         '
@@ -393,9 +393,9 @@ Partial Class frmMain
         '
         Me.btn_Total_Reset.AutoEllipsis = True
         Me.btn_Total_Reset.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.btn_Total_Reset.Location = New System.Drawing.Point(2, CMD_RQ_RESET)
+        Me.btn_Total_Reset.Location = New System.Drawing.Point(2, 13)
         Me.btn_Total_Reset.Name = "btn_Total_Reset"
-        Me.btn_Total_Reset.Size = New System.Drawing.Size(44, CMD_PC_SAFE_OPEN)
+        Me.btn_Total_Reset.Size = New System.Drawing.Size(44, 20)
         Me.btn_Total_Reset.TabIndex = 2
         Me.btn_Total_Reset.Text = "Reset"
         Me.btn_Total_Reset.UseVisualStyleBackColor = True
@@ -406,7 +406,7 @@ Partial Class frmMain
         Me.lbl_TotalRecords.ForeColor = System.Drawing.SystemColors.InfoText
         Me.lbl_TotalRecords.Location = New System.Drawing.Point(36, 16)
         Me.lbl_TotalRecords.Name = "lbl_TotalRecords"
-        Me.lbl_TotalRecords.Size = New System.Drawing.Size(55, CMD_WRITE_FIRM_PAGE256)
+        Me.lbl_TotalRecords.Size = New System.Drawing.Size(55, 15)
         Me.lbl_TotalRecords.TabIndex = 0
         Me.lbl_TotalRecords.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
@@ -416,8 +416,8 @@ Partial Class frmMain
         Me.cmd_SaveLogg.Enabled = False
         Me.cmd_SaveLogg.Location = New System.Drawing.Point(250, 361)
         Me.cmd_SaveLogg.Name = "cmd_SaveLogg"
-        Me.cmd_SaveLogg.Size = New System.Drawing.Size(80, CMD_SET_CODE)
-        Me.cmd_SaveLogg.TabIndex = CMD_SET_TIME
+        Me.cmd_SaveLogg.Size = New System.Drawing.Size(80, 25)
+        Me.cmd_SaveLogg.TabIndex = 27
         Me.cmd_SaveLogg.Text = "Save as.."
         Me.cmd_SaveLogg.UseVisualStyleBackColor = True
         '
@@ -427,8 +427,8 @@ Partial Class frmMain
         Me.cmd_read_SafeLogg.Enabled = False
         Me.cmd_read_SafeLogg.Location = New System.Drawing.Point(346, 361)
         Me.cmd_read_SafeLogg.Name = "cmd_read_SafeLogg"
-        Me.cmd_read_SafeLogg.Size = New System.Drawing.Size(70, CMD_SET_CODE)
-        Me.cmd_read_SafeLogg.TabIndex = CMD_SET_CODE
+        Me.cmd_read_SafeLogg.Size = New System.Drawing.Size(70, 25)
+        Me.cmd_read_SafeLogg.TabIndex = 25
         Me.cmd_read_SafeLogg.Text = "Reading"
         Me.cmd_read_SafeLogg.UseVisualStyleBackColor = True
         '
@@ -542,7 +542,7 @@ Partial Class frmMain
         Me.tab_languages.Controls.Add(Me.cmd_Read_Str_Table)
         Me.tab_languages.Controls.Add(Me.cmd_DownLoad_Str_Table)
         Me.tab_languages.Controls.Add(Me.gprbox_languages)
-        Me.tab_languages.Location = New System.Drawing.Point(4, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.tab_languages.Location = New System.Drawing.Point(4, 22)
         Me.tab_languages.Name = "tab_languages"
         Me.tab_languages.Padding = New System.Windows.Forms.Padding(3)
         Me.tab_languages.Size = New System.Drawing.Size(429, 398)
@@ -555,8 +555,8 @@ Partial Class frmMain
         Me.cmd_LoadFromFile.AutoEllipsis = True
         Me.cmd_LoadFromFile.Location = New System.Drawing.Point(101, 362)
         Me.cmd_LoadFromFile.Name = "cmd_LoadFromFile"
-        Me.cmd_LoadFromFile.Size = New System.Drawing.Size(87, CMD_SET_CODE)
-        Me.cmd_LoadFromFile.TabIndex = CMD_SET_TIME
+        Me.cmd_LoadFromFile.Size = New System.Drawing.Size(87, 25)
+        Me.cmd_LoadFromFile.TabIndex = 27
         Me.cmd_LoadFromFile.Text = "Load from File"
         Me.cmd_LoadFromFile.UseVisualStyleBackColor = True
         '
@@ -564,10 +564,10 @@ Partial Class frmMain
         '
         Me.cmd_SaveToFile.AutoEllipsis = True
         Me.cmd_SaveToFile.Enabled = False
-        Me.cmd_SaveToFile.Location = New System.Drawing.Point(CMD_WRITE_FIRM_PAGE256, 362)
+        Me.cmd_SaveToFile.Location = New System.Drawing.Point(15, 362)
         Me.cmd_SaveToFile.Name = "cmd_SaveToFile"
-        Me.cmd_SaveToFile.Size = New System.Drawing.Size(80, CMD_SET_CODE)
-        Me.cmd_SaveToFile.TabIndex = CMD_NACK
+        Me.cmd_SaveToFile.Size = New System.Drawing.Size(80, 25)
+        Me.cmd_SaveToFile.TabIndex = 26
         Me.cmd_SaveToFile.Text = "Save to File"
         Me.cmd_SaveToFile.UseVisualStyleBackColor = True
         '
@@ -577,8 +577,8 @@ Partial Class frmMain
         Me.cmd_Restore_Str_Table.Enabled = False
         Me.cmd_Restore_Str_Table.Location = New System.Drawing.Point(194, 362)
         Me.cmd_Restore_Str_Table.Name = "cmd_Restore_Str_Table"
-        Me.cmd_Restore_Str_Table.Size = New System.Drawing.Size(70, CMD_SET_CODE)
-        Me.cmd_Restore_Str_Table.TabIndex = CMD_SET_CODE
+        Me.cmd_Restore_Str_Table.Size = New System.Drawing.Size(70, 25)
+        Me.cmd_Restore_Str_Table.TabIndex = 25
         Me.cmd_Restore_Str_Table.Text = "Restore"
         Me.cmd_Restore_Str_Table.UseVisualStyleBackColor = True
         '
@@ -588,8 +588,8 @@ Partial Class frmMain
         Me.cmd_Read_Str_Table.Enabled = False
         Me.cmd_Read_Str_Table.Location = New System.Drawing.Point(270, 362)
         Me.cmd_Read_Str_Table.Name = "cmd_Read_Str_Table"
-        Me.cmd_Read_Str_Table.Size = New System.Drawing.Size(70, CMD_SET_CODE)
-        Me.cmd_Read_Str_Table.TabIndex = CMD_SET_RIGHTS
+        Me.cmd_Read_Str_Table.Size = New System.Drawing.Size(70, 25)
+        Me.cmd_Read_Str_Table.TabIndex = 24
         Me.cmd_Read_Str_Table.Text = "Reading"
         Me.cmd_Read_Str_Table.UseVisualStyleBackColor = True
         '
@@ -599,8 +599,8 @@ Partial Class frmMain
         Me.cmd_DownLoad_Str_Table.Enabled = False
         Me.cmd_DownLoad_Str_Table.Location = New System.Drawing.Point(346, 362)
         Me.cmd_DownLoad_Str_Table.Name = "cmd_DownLoad_Str_Table"
-        Me.cmd_DownLoad_Str_Table.Size = New System.Drawing.Size(70, CMD_SET_CODE)
-        Me.cmd_DownLoad_Str_Table.TabIndex = CMD_PC_CLEAR_OPEN_FLOW
+        Me.cmd_DownLoad_Str_Table.Size = New System.Drawing.Size(70, 25)
+        Me.cmd_DownLoad_Str_Table.TabIndex = 22
         Me.cmd_DownLoad_Str_Table.Text = "Writing"
         Me.cmd_DownLoad_Str_Table.UseVisualStyleBackColor = True
         '
@@ -679,7 +679,7 @@ Partial Class frmMain
         Me.tab_syslog.BackColor = System.Drawing.SystemColors.ButtonFace
         Me.tab_syslog.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.tab_syslog.Controls.Add(Me.grpbox_EventLog)
-        Me.tab_syslog.Location = New System.Drawing.Point(4, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.tab_syslog.Location = New System.Drawing.Point(4, 22)
         Me.tab_syslog.Name = "tab_syslog"
         Me.tab_syslog.Padding = New System.Windows.Forms.Padding(3)
         Me.tab_syslog.Size = New System.Drawing.Size(429, 398)
@@ -714,7 +714,7 @@ Partial Class frmMain
         Me.tab_opration.Controls.Add(Me.prb_Activity)
         Me.tab_opration.Controls.Add(Me.cmd_Alarm)
         Me.tab_opration.Controls.Add(Me.grpbox_SafeOperations)
-        Me.tab_opration.Location = New System.Drawing.Point(4, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.tab_opration.Location = New System.Drawing.Point(4, 22)
         Me.tab_opration.Name = "tab_opration"
         Me.tab_opration.Padding = New System.Windows.Forms.Padding(3)
         Me.tab_opration.Size = New System.Drawing.Size(429, 398)
@@ -726,7 +726,7 @@ Partial Class frmMain
         '
         Me.prb_Activity.Location = New System.Drawing.Point(-1, 349)
         Me.prb_Activity.Name = "prb_Activity"
-        Me.prb_Activity.Size = New System.Drawing.Size(425, CMD_SEND_SETTINGS)
+        Me.prb_Activity.Size = New System.Drawing.Size(425, 10)
         Me.prb_Activity.TabIndex = 3
         '
         'cmd_Alarm
@@ -738,7 +738,7 @@ Partial Class frmMain
         Me.cmd_Alarm.ForeColor = System.Drawing.SystemColors.ControlText
         Me.cmd_Alarm.Location = New System.Drawing.Point(262, 363)
         Me.cmd_Alarm.Name = "cmd_Alarm"
-        Me.cmd_Alarm.Size = New System.Drawing.Size(148, CMD_PC_EXIT)
+        Me.cmd_Alarm.Size = New System.Drawing.Size(148, 28)
         Me.cmd_Alarm.TabIndex = 1
         Me.cmd_Alarm.Text = "Alarm"
         Me.cmd_Alarm.UseVisualStyleBackColor = False
@@ -774,9 +774,9 @@ Partial Class frmMain
         'cmd_OpenAll
         '
         Me.cmd_OpenAll.AutoEllipsis = True
-        Me.cmd_OpenAll.Location = New System.Drawing.Point(257, CMD_WRITE_SETTINGS)
+        Me.cmd_OpenAll.Location = New System.Drawing.Point(257, 17)
         Me.cmd_OpenAll.Name = "cmd_OpenAll"
-        Me.cmd_OpenAll.Size = New System.Drawing.Size(120, CMD_PC_EXIT)
+        Me.cmd_OpenAll.Size = New System.Drawing.Size(120, 28)
         Me.cmd_OpenAll.TabIndex = 5
         Me.cmd_OpenAll.Text = "Időzitett nyitás"
         Me.cmd_OpenAll.UseVisualStyleBackColor = True
@@ -786,7 +786,7 @@ Partial Class frmMain
         Me.chk_OpenImedAll.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.chk_OpenImedAll.Location = New System.Drawing.Point(383, 14)
         Me.chk_OpenImedAll.Name = "chk_OpenImedAll"
-        Me.chk_OpenImedAll.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_OpenImedAll.Size = New System.Drawing.Size(25, 31)
         Me.chk_OpenImedAll.TabIndex = 4
         Me.chk_OpenImedAll.Text = "A"
         Me.chk_OpenImedAll.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -810,18 +810,18 @@ Partial Class frmMain
         '
         Me.lbl_SafeStatus4.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lbl_SafeStatus4.ForeColor = System.Drawing.Color.OrangeRed
-        Me.lbl_SafeStatus4.Location = New System.Drawing.Point(6, CMD_PC_SAFE_IMED_OPEN)
+        Me.lbl_SafeStatus4.Location = New System.Drawing.Point(6, 21)
         Me.lbl_SafeStatus4.Name = "lbl_SafeStatus4"
-        Me.lbl_SafeStatus4.Size = New System.Drawing.Size(220, CMD_PC_SAFE_OPEN)
+        Me.lbl_SafeStatus4.Size = New System.Drawing.Size(220, 20)
         Me.lbl_SafeStatus4.TabIndex = 6
         Me.lbl_SafeStatus4.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cmd_Open4
         '
         Me.cmd_Open4.AutoEllipsis = True
-        Me.cmd_Open4.Location = New System.Drawing.Point(257, CMD_WRITE_SETTINGS)
+        Me.cmd_Open4.Location = New System.Drawing.Point(257, 17)
         Me.cmd_Open4.Name = "cmd_Open4"
-        Me.cmd_Open4.Size = New System.Drawing.Size(120, CMD_PC_EXIT)
+        Me.cmd_Open4.Size = New System.Drawing.Size(120, 28)
         Me.cmd_Open4.TabIndex = 5
         Me.cmd_Open4.Text = "Időzitett nyitás"
         Me.cmd_Open4.UseVisualStyleBackColor = True
@@ -831,7 +831,7 @@ Partial Class frmMain
         Me.chk_OpenImed4.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.chk_OpenImed4.Location = New System.Drawing.Point(383, 14)
         Me.chk_OpenImed4.Name = "chk_OpenImed4"
-        Me.chk_OpenImed4.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_OpenImed4.Size = New System.Drawing.Size(25, 31)
         Me.chk_OpenImed4.TabIndex = 4
         Me.chk_OpenImed4.Text = "A"
         Me.chk_OpenImed4.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -855,18 +855,18 @@ Partial Class frmMain
         '
         Me.lbl_SafeStatus3.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lbl_SafeStatus3.ForeColor = System.Drawing.Color.OrangeRed
-        Me.lbl_SafeStatus3.Location = New System.Drawing.Point(6, CMD_PC_SAFE_IMED_OPEN)
+        Me.lbl_SafeStatus3.Location = New System.Drawing.Point(6, 21)
         Me.lbl_SafeStatus3.Name = "lbl_SafeStatus3"
-        Me.lbl_SafeStatus3.Size = New System.Drawing.Size(220, CMD_PC_SAFE_OPEN)
+        Me.lbl_SafeStatus3.Size = New System.Drawing.Size(220, 20)
         Me.lbl_SafeStatus3.TabIndex = 6
         Me.lbl_SafeStatus3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cmd_Open3
         '
         Me.cmd_Open3.AutoEllipsis = True
-        Me.cmd_Open3.Location = New System.Drawing.Point(257, CMD_WRITE_SETTINGS)
+        Me.cmd_Open3.Location = New System.Drawing.Point(257, 17)
         Me.cmd_Open3.Name = "cmd_Open3"
-        Me.cmd_Open3.Size = New System.Drawing.Size(120, CMD_PC_EXIT)
+        Me.cmd_Open3.Size = New System.Drawing.Size(120, 28)
         Me.cmd_Open3.TabIndex = 5
         Me.cmd_Open3.Text = "Időzitett nyitás"
         Me.cmd_Open3.UseVisualStyleBackColor = True
@@ -876,7 +876,7 @@ Partial Class frmMain
         Me.chk_OpenImed3.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.chk_OpenImed3.Location = New System.Drawing.Point(383, 14)
         Me.chk_OpenImed3.Name = "chk_OpenImed3"
-        Me.chk_OpenImed3.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_OpenImed3.Size = New System.Drawing.Size(25, 31)
         Me.chk_OpenImed3.TabIndex = 4
         Me.chk_OpenImed3.Text = "A"
         Me.chk_OpenImed3.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -900,18 +900,18 @@ Partial Class frmMain
         '
         Me.lbl_SafeStatus2.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lbl_SafeStatus2.ForeColor = System.Drawing.Color.OrangeRed
-        Me.lbl_SafeStatus2.Location = New System.Drawing.Point(6, CMD_PC_SAFE_IMED_OPEN)
+        Me.lbl_SafeStatus2.Location = New System.Drawing.Point(6, 21)
         Me.lbl_SafeStatus2.Name = "lbl_SafeStatus2"
-        Me.lbl_SafeStatus2.Size = New System.Drawing.Size(220, CMD_PC_SAFE_OPEN)
+        Me.lbl_SafeStatus2.Size = New System.Drawing.Size(220, 20)
         Me.lbl_SafeStatus2.TabIndex = 6
         Me.lbl_SafeStatus2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cmd_Open2
         '
         Me.cmd_Open2.AutoEllipsis = True
-        Me.cmd_Open2.Location = New System.Drawing.Point(257, CMD_WRITE_SETTINGS)
+        Me.cmd_Open2.Location = New System.Drawing.Point(257, 17)
         Me.cmd_Open2.Name = "cmd_Open2"
-        Me.cmd_Open2.Size = New System.Drawing.Size(120, CMD_PC_EXIT)
+        Me.cmd_Open2.Size = New System.Drawing.Size(120, 28)
         Me.cmd_Open2.TabIndex = 5
         Me.cmd_Open2.Text = "Időzitett nyitás"
         Me.cmd_Open2.UseVisualStyleBackColor = True
@@ -921,7 +921,7 @@ Partial Class frmMain
         Me.chk_OpenImed2.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.chk_OpenImed2.Location = New System.Drawing.Point(383, 14)
         Me.chk_OpenImed2.Name = "chk_OpenImed2"
-        Me.chk_OpenImed2.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_OpenImed2.Size = New System.Drawing.Size(25, 31)
         Me.chk_OpenImed2.TabIndex = 4
         Me.chk_OpenImed2.Text = "A"
         Me.chk_OpenImed2.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -934,7 +934,7 @@ Partial Class frmMain
         Me.grpbox_Open1.Controls.Add(Me.cmd_Open1)
         Me.grpbox_Open1.Controls.Add(Me.chk_OpenImed1)
         Me.grpbox_Open1.Enabled = False
-        Me.grpbox_Open1.Location = New System.Drawing.Point(5, CMD_WRITE_FIRM_PAGE256)
+        Me.grpbox_Open1.Location = New System.Drawing.Point(5, 15)
         Me.grpbox_Open1.Name = "grpbox_Open1"
         Me.grpbox_Open1.Size = New System.Drawing.Size(414, 53)
         Me.grpbox_Open1.TabIndex = 2
@@ -945,18 +945,18 @@ Partial Class frmMain
         '
         Me.lbl_SafeStatus1.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lbl_SafeStatus1.ForeColor = System.Drawing.Color.OrangeRed
-        Me.lbl_SafeStatus1.Location = New System.Drawing.Point(6, CMD_PC_SAFE_IMED_OPEN)
+        Me.lbl_SafeStatus1.Location = New System.Drawing.Point(6, 21)
         Me.lbl_SafeStatus1.Name = "lbl_SafeStatus1"
-        Me.lbl_SafeStatus1.Size = New System.Drawing.Size(220, CMD_PC_SAFE_OPEN)
+        Me.lbl_SafeStatus1.Size = New System.Drawing.Size(220, 20)
         Me.lbl_SafeStatus1.TabIndex = 6
         Me.lbl_SafeStatus1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cmd_Open1
         '
         Me.cmd_Open1.AutoEllipsis = True
-        Me.cmd_Open1.Location = New System.Drawing.Point(257, CMD_WRITE_SETTINGS)
+        Me.cmd_Open1.Location = New System.Drawing.Point(257, 17)
         Me.cmd_Open1.Name = "cmd_Open1"
-        Me.cmd_Open1.Size = New System.Drawing.Size(120, CMD_PC_EXIT)
+        Me.cmd_Open1.Size = New System.Drawing.Size(120, 28)
         Me.cmd_Open1.TabIndex = 5
         Me.cmd_Open1.Text = "Időzitett nyitás"
         Me.cmd_Open1.UseVisualStyleBackColor = True
@@ -966,7 +966,7 @@ Partial Class frmMain
         Me.chk_OpenImed1.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
         Me.chk_OpenImed1.Location = New System.Drawing.Point(383, 14)
         Me.chk_OpenImed1.Name = "chk_OpenImed1"
-        Me.chk_OpenImed1.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_OpenImed1.Size = New System.Drawing.Size(25, 31)
         Me.chk_OpenImed1.TabIndex = 4
         Me.chk_OpenImed1.Text = "A"
         Me.chk_OpenImed1.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -987,19 +987,19 @@ Partial Class frmMain
         '
         'cmd_Password
         '
-        Me.cmd_Password.Location = New System.Drawing.Point(102, CMD_NACK)
+        Me.cmd_Password.Location = New System.Drawing.Point(102, 26)
         Me.cmd_Password.Name = "cmd_Password"
-        Me.cmd_Password.Size = New System.Drawing.Size(49, CMD_PC_LOGIN)
+        Me.cmd_Password.Size = New System.Drawing.Size(49, 23)
         Me.cmd_Password.TabIndex = 1
         Me.cmd_Password.Text = "Enter"
         Me.cmd_Password.UseVisualStyleBackColor = True
         '
         'txt_Password
         '
-        Me.txt_Password.Location = New System.Drawing.Point(16, CMD_SET_TIME)
+        Me.txt_Password.Location = New System.Drawing.Point(16, 27)
         Me.txt_Password.MaxLength = 8
         Me.txt_Password.Name = "txt_Password"
-        Me.txt_Password.Size = New System.Drawing.Size(77, CMD_PC_SAFE_OPEN)
+        Me.txt_Password.Size = New System.Drawing.Size(77, 20)
         Me.txt_Password.TabIndex = 0
         Me.txt_Password.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.txt_Password.UseSystemPasswordChar = True
@@ -1028,9 +1028,9 @@ Partial Class frmMain
         Me.lbl_UserId.AutoSize = True
         Me.lbl_UserId.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.lbl_UserId.ForeColor = System.Drawing.Color.OrangeRed
-        Me.lbl_UserId.Location = New System.Drawing.Point(9, CMD_SET_RIGHTS)
+        Me.lbl_UserId.Location = New System.Drawing.Point(9, 24)
         Me.lbl_UserId.Name = "lbl_UserId"
-        Me.lbl_UserId.Size = New System.Drawing.Size(0, CMD_SET_RIGHTS)
+        Me.lbl_UserId.Size = New System.Drawing.Size(0, 24)
         Me.lbl_UserId.TabIndex = 8
         Me.lbl_UserId.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1038,9 +1038,9 @@ Partial Class frmMain
         '
         Me.chk_S1.AutoCheck = False
         Me.chk_S1.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_S1.Location = New System.Drawing.Point(221, CMD_WRITE_SETTINGS)
+        Me.chk_S1.Location = New System.Drawing.Point(221, 17)
         Me.chk_S1.Name = "chk_S1"
-        Me.chk_S1.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_S1.Size = New System.Drawing.Size(25, 31)
         Me.chk_S1.TabIndex = 7
         Me.chk_S1.Text = "S1"
         Me.chk_S1.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -1051,9 +1051,9 @@ Partial Class frmMain
         '
         Me.chk_S2.AutoCheck = False
         Me.chk_S2.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_S2.Location = New System.Drawing.Point(196, CMD_WRITE_SETTINGS)
+        Me.chk_S2.Location = New System.Drawing.Point(196, 17)
         Me.chk_S2.Name = "chk_S2"
-        Me.chk_S2.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_S2.Size = New System.Drawing.Size(25, 31)
         Me.chk_S2.TabIndex = 6
         Me.chk_S2.Text = "S2"
         Me.chk_S2.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -1064,9 +1064,9 @@ Partial Class frmMain
         '
         Me.chk_S3.AutoCheck = False
         Me.chk_S3.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_S3.Location = New System.Drawing.Point(171, CMD_WRITE_SETTINGS)
+        Me.chk_S3.Location = New System.Drawing.Point(171, 17)
         Me.chk_S3.Name = "chk_S3"
-        Me.chk_S3.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_S3.Size = New System.Drawing.Size(25, 31)
         Me.chk_S3.TabIndex = 5
         Me.chk_S3.Text = "S3"
         Me.chk_S3.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -1077,9 +1077,9 @@ Partial Class frmMain
         '
         Me.chk_S4.AutoCheck = False
         Me.chk_S4.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_S4.Location = New System.Drawing.Point(146, CMD_WRITE_SETTINGS)
+        Me.chk_S4.Location = New System.Drawing.Point(146, 17)
         Me.chk_S4.Name = "chk_S4"
-        Me.chk_S4.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_S4.Size = New System.Drawing.Size(25, 31)
         Me.chk_S4.TabIndex = 4
         Me.chk_S4.Text = "S4"
         Me.chk_S4.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -1090,9 +1090,9 @@ Partial Class frmMain
         '
         Me.chk_A.AutoCheck = False
         Me.chk_A.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_A.Location = New System.Drawing.Point(121, CMD_WRITE_SETTINGS)
+        Me.chk_A.Location = New System.Drawing.Point(121, 17)
         Me.chk_A.Name = "chk_A"
-        Me.chk_A.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_A.Size = New System.Drawing.Size(25, 31)
         Me.chk_A.TabIndex = 3
         Me.chk_A.Text = "A"
         Me.chk_A.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -1103,9 +1103,9 @@ Partial Class frmMain
         '
         Me.chk_P.AutoCheck = False
         Me.chk_P.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_P.Location = New System.Drawing.Point(96, CMD_WRITE_SETTINGS)
+        Me.chk_P.Location = New System.Drawing.Point(96, 17)
         Me.chk_P.Name = "chk_P"
-        Me.chk_P.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_P.Size = New System.Drawing.Size(25, 31)
         Me.chk_P.TabIndex = 2
         Me.chk_P.Text = "P"
         Me.chk_P.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -1116,9 +1116,9 @@ Partial Class frmMain
         '
         Me.chk_B.AutoCheck = False
         Me.chk_B.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_B.Location = New System.Drawing.Point(71, CMD_WRITE_SETTINGS)
+        Me.chk_B.Location = New System.Drawing.Point(71, 17)
         Me.chk_B.Name = "chk_B"
-        Me.chk_B.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_B.Size = New System.Drawing.Size(25, 31)
         Me.chk_B.TabIndex = 1
         Me.chk_B.Text = "B"
         Me.chk_B.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -1129,9 +1129,9 @@ Partial Class frmMain
         '
         Me.chk_I.AutoCheck = False
         Me.chk_I.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_I.Location = New System.Drawing.Point(46, CMD_WRITE_SETTINGS)
+        Me.chk_I.Location = New System.Drawing.Point(46, 17)
         Me.chk_I.Name = "chk_I"
-        Me.chk_I.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_I.Size = New System.Drawing.Size(25, 31)
         Me.chk_I.TabIndex = 0
         Me.chk_I.Text = "I"
         Me.chk_I.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -1164,7 +1164,7 @@ Partial Class frmMain
         Me.tab_settings.Controls.Add(Me.cmd_settings_save)
         Me.tab_settings.Controls.Add(Me.cmd_Validation)
         Me.tab_settings.Controls.Add(Me.grpbox_Settings)
-        Me.tab_settings.Location = New System.Drawing.Point(4, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.tab_settings.Location = New System.Drawing.Point(4, 22)
         Me.tab_settings.Name = "tab_settings"
         Me.tab_settings.Size = New System.Drawing.Size(429, 398)
         Me.tab_settings.TabIndex = 5
@@ -1178,8 +1178,8 @@ Partial Class frmMain
         Me.cmd_settings_read.Enabled = False
         Me.cmd_settings_read.Location = New System.Drawing.Point(55, 362)
         Me.cmd_settings_read.Name = "cmd_settings_read"
-        Me.cmd_settings_read.Size = New System.Drawing.Size(106, CMD_SET_RIGHTS)
-        Me.cmd_settings_read.TabIndex = CMD_PC_EXIT
+        Me.cmd_settings_read.Size = New System.Drawing.Size(106, 24)
+        Me.cmd_settings_read.TabIndex = 28
         Me.cmd_settings_read.Text = "Reading"
         Me.cmd_settings_read.UseVisualStyleBackColor = True
         Me.cmd_settings_read.Visible = False
@@ -1191,7 +1191,7 @@ Partial Class frmMain
         Me.cmd_settings_load.Enabled = False
         Me.cmd_settings_load.Location = New System.Drawing.Point(56, 361)
         Me.cmd_settings_load.Name = "cmd_settings_load"
-        Me.cmd_settings_load.Size = New System.Drawing.Size(106, CMD_SET_RIGHTS)
+        Me.cmd_settings_load.Size = New System.Drawing.Size(106, 24)
         Me.cmd_settings_load.TabIndex = 3
         Me.cmd_settings_load.Text = "Loading"
         Me.cmd_settings_load.UseVisualStyleBackColor = True
@@ -1203,7 +1203,7 @@ Partial Class frmMain
         Me.cmd_settings_save.Enabled = False
         Me.cmd_settings_save.Location = New System.Drawing.Point(181, 361)
         Me.cmd_settings_save.Name = "cmd_settings_save"
-        Me.cmd_settings_save.Size = New System.Drawing.Size(106, CMD_SET_RIGHTS)
+        Me.cmd_settings_save.Size = New System.Drawing.Size(106, 24)
         Me.cmd_settings_save.TabIndex = 2
         Me.cmd_settings_save.Text = "Save As"
         Me.cmd_settings_save.UseVisualStyleBackColor = True
@@ -1214,7 +1214,7 @@ Partial Class frmMain
         Me.cmd_Validation.Cursor = System.Windows.Forms.Cursors.Arrow
         Me.cmd_Validation.Location = New System.Drawing.Point(303, 361)
         Me.cmd_Validation.Name = "cmd_Validation"
-        Me.cmd_Validation.Size = New System.Drawing.Size(106, CMD_SET_RIGHTS)
+        Me.cmd_Validation.Size = New System.Drawing.Size(106, 24)
         Me.cmd_Validation.TabIndex = 1
         Me.cmd_Validation.Text = "Validation"
         Me.cmd_Validation.UseVisualStyleBackColor = True
@@ -1271,8 +1271,8 @@ Partial Class frmMain
         Me.cmd_SetTime.AutoEllipsis = True
         Me.cmd_SetTime.Location = New System.Drawing.Point(7, 62)
         Me.cmd_SetTime.Name = "cmd_SetTime"
-        Me.cmd_SetTime.Size = New System.Drawing.Size(114, CMD_PC_LOGIN)
-        Me.cmd_SetTime.TabIndex = CMD_SET_TIME
+        Me.cmd_SetTime.Size = New System.Drawing.Size(114, 23)
+        Me.cmd_SetTime.TabIndex = 27
         Me.cmd_SetTime.Text = ">"
         Me.cmd_SetTime.UseVisualStyleBackColor = True
         '
@@ -1281,8 +1281,8 @@ Partial Class frmMain
         Me.Button1.AutoEllipsis = True
         Me.Button1.Location = New System.Drawing.Point(-62, 58)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(16, CMD_PC_CLEAR_OPEN_FLOW)
-        Me.Button1.TabIndex = CMD_NACK
+        Me.Button1.Size = New System.Drawing.Size(16, 22)
+        Me.Button1.TabIndex = 26
         Me.Button1.Text = ">"
         Me.Button1.UseVisualStyleBackColor = True
         '
@@ -1294,8 +1294,8 @@ Partial Class frmMain
         Me.chk_SystemLog.Cursor = System.Windows.Forms.Cursors.Hand
         Me.chk_SystemLog.Location = New System.Drawing.Point(105, 44)
         Me.chk_SystemLog.Name = "chk_SystemLog"
-        Me.chk_SystemLog.Size = New System.Drawing.Size(16, CMD_RQ_RESET)
-        Me.chk_SystemLog.TabIndex = CMD_SET_CODE
+        Me.chk_SystemLog.Size = New System.Drawing.Size(16, 13)
+        Me.chk_SystemLog.TabIndex = 25
         Me.chk_SystemLog.UseVisualStyleBackColor = True
         '
         'lbl_SystemLog
@@ -1303,8 +1303,8 @@ Partial Class frmMain
         Me.lbl_SystemLog.ForeColor = System.Drawing.SystemColors.ActiveCaption
         Me.lbl_SystemLog.Location = New System.Drawing.Point(8, 43)
         Me.lbl_SystemLog.Name = "lbl_SystemLog"
-        Me.lbl_SystemLog.Size = New System.Drawing.Size(88, CMD_WRITE_FIRM_PAGE256)
-        Me.lbl_SystemLog.TabIndex = CMD_SET_RIGHTS
+        Me.lbl_SystemLog.Size = New System.Drawing.Size(88, 15)
+        Me.lbl_SystemLog.TabIndex = 24
         Me.lbl_SystemLog.Text = "System Log"
         Me.lbl_SystemLog.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -1313,8 +1313,8 @@ Partial Class frmMain
         Me.cmd_Codes.AutoEllipsis = True
         Me.cmd_Codes.Location = New System.Drawing.Point(8, 16)
         Me.cmd_Codes.Name = "cmd_Codes"
-        Me.cmd_Codes.Size = New System.Drawing.Size(35, CMD_PC_LOGIN)
-        Me.cmd_Codes.TabIndex = CMD_PC_CLEAR_OPEN_FLOW
+        Me.cmd_Codes.Size = New System.Drawing.Size(35, 23)
+        Me.cmd_Codes.TabIndex = 22
         Me.cmd_Codes.Text = ">"
         Me.cmd_Codes.UseVisualStyleBackColor = True
         '
@@ -1324,7 +1324,7 @@ Partial Class frmMain
         Me.lbl_LngSelect.Location = New System.Drawing.Point(274, 18)
         Me.lbl_LngSelect.Name = "lbl_LngSelect"
         Me.lbl_LngSelect.Size = New System.Drawing.Size(92, 14)
-        Me.lbl_LngSelect.TabIndex = CMD_PC_SAFE_IMED_OPEN
+        Me.lbl_LngSelect.TabIndex = 21
         Me.lbl_LngSelect.Text = "Language select"
         Me.lbl_LngSelect.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -1332,12 +1332,12 @@ Partial Class frmMain
         '
         Me.cmb_SetLng.FormattingEnabled = True
         Me.cmb_SetLng.Items.AddRange(New Object() {"1", "2", "3", "4"})
-        Me.cmb_SetLng.Location = New System.Drawing.Point(370, CMD_WRITE_FIRM_PAGE256)
+        Me.cmb_SetLng.Location = New System.Drawing.Point(370, 15)
         Me.cmb_SetLng.MaxDropDownItems = 4
         Me.cmb_SetLng.MaxLength = 1
         Me.cmb_SetLng.Name = "cmb_SetLng"
-        Me.cmb_SetLng.Size = New System.Drawing.Size(35, CMD_PC_SAFE_IMED_OPEN)
-        Me.cmb_SetLng.TabIndex = CMD_PC_SAFE_OPEN
+        Me.cmb_SetLng.Size = New System.Drawing.Size(35, 21)
+        Me.cmb_SetLng.TabIndex = 20
         '
         'chk_KeySound
         '
@@ -1348,7 +1348,7 @@ Partial Class frmMain
         Me.chk_KeySound.Location = New System.Drawing.Point(246, 66)
         Me.chk_KeySound.Name = "chk_KeySound"
         Me.chk_KeySound.Size = New System.Drawing.Size(18, 14)
-        Me.chk_KeySound.TabIndex = CMD_PC_ALARM
+        Me.chk_KeySound.TabIndex = 19
         Me.chk_KeySound.UseVisualStyleBackColor = True
         '
         'lbl_KeySound
@@ -1370,7 +1370,7 @@ Partial Class frmMain
         Me.chk_OpenSound.Location = New System.Drawing.Point(246, 18)
         Me.chk_OpenSound.Name = "chk_OpenSound"
         Me.chk_OpenSound.Size = New System.Drawing.Size(18, 14)
-        Me.chk_OpenSound.TabIndex = CMD_WRITE_SETTINGS
+        Me.chk_OpenSound.TabIndex = 17
         Me.chk_OpenSound.UseVisualStyleBackColor = True
         '
         'chk_CloseSound
@@ -1388,10 +1388,10 @@ Partial Class frmMain
         'lbl_OpenSound
         '
         Me.lbl_OpenSound.ForeColor = System.Drawing.SystemColors.ActiveCaption
-        Me.lbl_OpenSound.Location = New System.Drawing.Point(131, CMD_WRITE_SETTINGS)
+        Me.lbl_OpenSound.Location = New System.Drawing.Point(131, 17)
         Me.lbl_OpenSound.Name = "lbl_OpenSound"
         Me.lbl_OpenSound.Size = New System.Drawing.Size(108, 16)
-        Me.lbl_OpenSound.TabIndex = CMD_WRITE_FIRM_PAGE256
+        Me.lbl_OpenSound.TabIndex = 15
         Me.lbl_OpenSound.Text = "Open sound enable"
         Me.lbl_OpenSound.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -1414,7 +1414,7 @@ Partial Class frmMain
         Me.chk_SilentAlarm.Location = New System.Drawing.Point(389, 42)
         Me.chk_SilentAlarm.Name = "chk_SilentAlarm"
         Me.chk_SilentAlarm.Size = New System.Drawing.Size(18, 14)
-        Me.chk_SilentAlarm.TabIndex = CMD_RQ_RESET
+        Me.chk_SilentAlarm.TabIndex = 13
         Me.chk_SilentAlarm.UseVisualStyleBackColor = True
         '
         'chk_CodeRepeat
@@ -1423,10 +1423,10 @@ Partial Class frmMain
         Me.chk_CodeRepeat.Checked = True
         Me.chk_CodeRepeat.CheckState = System.Windows.Forms.CheckState.Indeterminate
         Me.chk_CodeRepeat.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.chk_CodeRepeat.Location = New System.Drawing.Point(390, SRT_TABLE_LINE)
+        Me.chk_CodeRepeat.Location = New System.Drawing.Point(390, 67)
         Me.chk_CodeRepeat.Name = "chk_CodeRepeat"
         Me.chk_CodeRepeat.Size = New System.Drawing.Size(18, 14)
-        Me.chk_CodeRepeat.TabIndex = CMD_READ_STR_PUFFER_PAGE
+        Me.chk_CodeRepeat.TabIndex = 12
         Me.chk_CodeRepeat.UseVisualStyleBackColor = True
         '
         'lbl_SilentAlarm
@@ -1435,7 +1435,7 @@ Partial Class frmMain
         Me.lbl_SilentAlarm.Location = New System.Drawing.Point(274, 41)
         Me.lbl_SilentAlarm.Name = "lbl_SilentAlarm"
         Me.lbl_SilentAlarm.Size = New System.Drawing.Size(108, 16)
-        Me.lbl_SilentAlarm.TabIndex = CMD_RESTR_STR_TABLE
+        Me.lbl_SilentAlarm.TabIndex = 11
         Me.lbl_SilentAlarm.Text = "Silent Alarm enable"
         Me.lbl_SilentAlarm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -1445,7 +1445,7 @@ Partial Class frmMain
         Me.lbl_CodeRepeat.Location = New System.Drawing.Point(274, 66)
         Me.lbl_CodeRepeat.Name = "lbl_CodeRepeat"
         Me.lbl_CodeRepeat.Size = New System.Drawing.Size(108, 16)
-        Me.lbl_CodeRepeat.TabIndex = CMD_SEND_SETTINGS
+        Me.lbl_CodeRepeat.TabIndex = 10
         Me.lbl_CodeRepeat.Text = "Code repeat enable"
         Me.lbl_CodeRepeat.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -1487,7 +1487,7 @@ Partial Class frmMain
         Me.lbl_ProgramTimeout.Location = New System.Drawing.Point(8, 87)
         Me.lbl_ProgramTimeout.Name = "lbl_ProgramTimeout"
         Me.lbl_ProgramTimeout.Size = New System.Drawing.Size(95, 18)
-        Me.lbl_ProgramTimeout.TabIndex = CMD_SET_TIME
+        Me.lbl_ProgramTimeout.TabIndex = 27
         Me.lbl_ProgramTimeout.Text = "Inactive time [min.]"
         Me.lbl_ProgramTimeout.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -1499,8 +1499,8 @@ Partial Class frmMain
         Me.cmb_ProgramTimeout.MaxDropDownItems = 16
         Me.cmb_ProgramTimeout.MaxLength = 1
         Me.cmb_ProgramTimeout.Name = "cmb_ProgramTimeout"
-        Me.cmb_ProgramTimeout.Size = New System.Drawing.Size(41, CMD_PC_SAFE_IMED_OPEN)
-        Me.cmb_ProgramTimeout.TabIndex = CMD_NACK
+        Me.cmb_ProgramTimeout.Size = New System.Drawing.Size(41, 21)
+        Me.cmb_ProgramTimeout.TabIndex = 26
         '
         'lbl_Version
         '
@@ -1508,7 +1508,7 @@ Partial Class frmMain
         Me.lbl_Version.Location = New System.Drawing.Point(257, 92)
         Me.lbl_Version.Name = "lbl_Version"
         Me.lbl_Version.Size = New System.Drawing.Size(148, 16)
-        Me.lbl_Version.TabIndex = CMD_SET_CODE
+        Me.lbl_Version.TabIndex = 25
         Me.lbl_Version.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'cmd_FirmWareDownLoad
@@ -1517,8 +1517,8 @@ Partial Class frmMain
         Me.cmd_FirmWareDownLoad.Cursor = System.Windows.Forms.Cursors.Default
         Me.cmd_FirmWareDownLoad.Location = New System.Drawing.Point(151, 66)
         Me.cmd_FirmWareDownLoad.Name = "cmd_FirmWareDownLoad"
-        Me.cmd_FirmWareDownLoad.Size = New System.Drawing.Size(111, CMD_SET_RIGHTS)
-        Me.cmd_FirmWareDownLoad.TabIndex = CMD_SET_RIGHTS
+        Me.cmd_FirmWareDownLoad.Size = New System.Drawing.Size(111, 24)
+        Me.cmd_FirmWareDownLoad.TabIndex = 24
         Me.cmd_FirmWareDownLoad.Text = "FirmWare download"
         Me.cmd_FirmWareDownLoad.UseVisualStyleBackColor = True
         '
@@ -1528,7 +1528,7 @@ Partial Class frmMain
         Me.cmd_RestoreSettings.Cursor = System.Windows.Forms.Cursors.Default
         Me.cmd_RestoreSettings.Location = New System.Drawing.Point(151, 40)
         Me.cmd_RestoreSettings.Name = "cmd_RestoreSettings"
-        Me.cmd_RestoreSettings.Size = New System.Drawing.Size(111, CMD_SET_RIGHTS)
+        Me.cmd_RestoreSettings.Size = New System.Drawing.Size(111, 24)
         Me.cmd_RestoreSettings.TabIndex = 14
         Me.cmd_RestoreSettings.Text = "Factory settings"
         Me.cmd_RestoreSettings.UseVisualStyleBackColor = True
@@ -1542,7 +1542,7 @@ Partial Class frmMain
         Me.chk_EnableBlinker.Location = New System.Drawing.Point(389, 45)
         Me.chk_EnableBlinker.Name = "chk_EnableBlinker"
         Me.chk_EnableBlinker.Size = New System.Drawing.Size(18, 14)
-        Me.chk_EnableBlinker.TabIndex = CMD_RQ_RESET
+        Me.chk_EnableBlinker.TabIndex = 13
         Me.chk_EnableBlinker.UseVisualStyleBackColor = True
         '
         'chk_ExtAlarm
@@ -1554,7 +1554,7 @@ Partial Class frmMain
         Me.chk_ExtAlarm.Location = New System.Drawing.Point(390, 70)
         Me.chk_ExtAlarm.Name = "chk_ExtAlarm"
         Me.chk_ExtAlarm.Size = New System.Drawing.Size(18, 14)
-        Me.chk_ExtAlarm.TabIndex = CMD_READ_STR_PUFFER_PAGE
+        Me.chk_ExtAlarm.TabIndex = 12
         Me.chk_ExtAlarm.UseVisualStyleBackColor = True
         '
         'lbl_EnableBlinker
@@ -1563,7 +1563,7 @@ Partial Class frmMain
         Me.lbl_EnableBlinker.Location = New System.Drawing.Point(276, 44)
         Me.lbl_EnableBlinker.Name = "lbl_EnableBlinker"
         Me.lbl_EnableBlinker.Size = New System.Drawing.Size(108, 16)
-        Me.lbl_EnableBlinker.TabIndex = CMD_RESTR_STR_TABLE
+        Me.lbl_EnableBlinker.TabIndex = 11
         Me.lbl_EnableBlinker.Text = "Blinker enable"
         Me.lbl_EnableBlinker.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -1573,14 +1573,14 @@ Partial Class frmMain
         Me.lbl_ExtAlarm.Location = New System.Drawing.Point(276, 69)
         Me.lbl_ExtAlarm.Name = "lbl_ExtAlarm"
         Me.lbl_ExtAlarm.Size = New System.Drawing.Size(108, 16)
-        Me.lbl_ExtAlarm.TabIndex = CMD_SEND_SETTINGS
+        Me.lbl_ExtAlarm.TabIndex = 10
         Me.lbl_ExtAlarm.Text = "Ext Alarm enable"
         Me.lbl_ExtAlarm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'lbl_OpenTime
         '
         Me.lbl_OpenTime.ForeColor = System.Drawing.SystemColors.ActiveCaption
-        Me.lbl_OpenTime.Location = New System.Drawing.Point(8, SRT_TABLE_LINE)
+        Me.lbl_OpenTime.Location = New System.Drawing.Point(8, 67)
         Me.lbl_OpenTime.Name = "lbl_OpenTime"
         Me.lbl_OpenTime.Size = New System.Drawing.Size(95, 16)
         Me.lbl_OpenTime.TabIndex = 9
@@ -1595,7 +1595,7 @@ Partial Class frmMain
         Me.txt_OpenTime.MaxLength = 3
         Me.txt_OpenTime.Name = "txt_OpenTime"
         Me.txt_OpenTime.ReadOnly = True
-        Me.txt_OpenTime.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_OpenTime.Size = New System.Drawing.Size(32, 20)
         Me.txt_OpenTime.TabIndex = 8
         Me.txt_OpenTime.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.txt_OpenTime.WordWrap = False
@@ -1618,7 +1618,7 @@ Partial Class frmMain
         Me.txt_MinCodeLenght.MaxLength = 3
         Me.txt_MinCodeLenght.Name = "txt_MinCodeLenght"
         Me.txt_MinCodeLenght.ReadOnly = True
-        Me.txt_MinCodeLenght.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_MinCodeLenght.Size = New System.Drawing.Size(32, 20)
         Me.txt_MinCodeLenght.TabIndex = 6
         Me.txt_MinCodeLenght.TabStop = False
         Me.txt_MinCodeLenght.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
@@ -1626,7 +1626,7 @@ Partial Class frmMain
         'lbl_AlarmTime
         '
         Me.lbl_AlarmTime.ForeColor = System.Drawing.SystemColors.ActiveCaption
-        Me.lbl_AlarmTime.Location = New System.Drawing.Point(276, CMD_PC_ALARM)
+        Me.lbl_AlarmTime.Location = New System.Drawing.Point(276, 19)
         Me.lbl_AlarmTime.Name = "lbl_AlarmTime"
         Me.lbl_AlarmTime.Size = New System.Drawing.Size(89, 16)
         Me.lbl_AlarmTime.TabIndex = 5
@@ -1637,11 +1637,11 @@ Partial Class frmMain
         '
         Me.txt_AlarmTime.BackColor = System.Drawing.SystemColors.Window
         Me.txt_AlarmTime.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.txt_AlarmTime.Location = New System.Drawing.Point(373, CMD_WRITE_SETTINGS)
+        Me.txt_AlarmTime.Location = New System.Drawing.Point(373, 17)
         Me.txt_AlarmTime.MaxLength = 3
         Me.txt_AlarmTime.Name = "txt_AlarmTime"
         Me.txt_AlarmTime.ReadOnly = True
-        Me.txt_AlarmTime.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_AlarmTime.Size = New System.Drawing.Size(32, 20)
         Me.txt_AlarmTime.TabIndex = 4
         Me.txt_AlarmTime.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.txt_AlarmTime.WordWrap = False
@@ -1649,9 +1649,9 @@ Partial Class frmMain
         'lbl_AlarmCode
         '
         Me.lbl_AlarmCode.ForeColor = System.Drawing.SystemColors.ActiveCaption
-        Me.lbl_AlarmCode.Location = New System.Drawing.Point(STATUS_PAGE_SIZE, 18)
+        Me.lbl_AlarmCode.Location = New System.Drawing.Point(149, 18)
         Me.lbl_AlarmCode.Name = "lbl_AlarmCode"
-        Me.lbl_AlarmCode.Size = New System.Drawing.Size(79, CMD_PC_ALARM)
+        Me.lbl_AlarmCode.Size = New System.Drawing.Size(79, 19)
         Me.lbl_AlarmCode.TabIndex = 3
         Me.lbl_AlarmCode.Text = "AlarmCode"
         Me.lbl_AlarmCode.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1660,20 +1660,20 @@ Partial Class frmMain
         '
         Me.txt_AlarmCode.BackColor = System.Drawing.SystemColors.Window
         Me.txt_AlarmCode.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.txt_AlarmCode.Location = New System.Drawing.Point(230, CMD_WRITE_SETTINGS)
+        Me.txt_AlarmCode.Location = New System.Drawing.Point(230, 17)
         Me.txt_AlarmCode.MaxLength = 3
         Me.txt_AlarmCode.Name = "txt_AlarmCode"
         Me.txt_AlarmCode.ReadOnly = True
-        Me.txt_AlarmCode.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_AlarmCode.Size = New System.Drawing.Size(32, 20)
         Me.txt_AlarmCode.TabIndex = 2
         Me.txt_AlarmCode.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'lbl_SafeCount
         '
         Me.lbl_SafeCount.ForeColor = System.Drawing.SystemColors.ActiveCaption
-        Me.lbl_SafeCount.Location = New System.Drawing.Point(8, CMD_WRITE_SETTINGS)
+        Me.lbl_SafeCount.Location = New System.Drawing.Point(8, 17)
         Me.lbl_SafeCount.Name = "lbl_SafeCount"
-        Me.lbl_SafeCount.Size = New System.Drawing.Size(89, CMD_PC_SAFE_OPEN)
+        Me.lbl_SafeCount.Size = New System.Drawing.Size(89, 20)
         Me.lbl_SafeCount.TabIndex = 1
         Me.lbl_SafeCount.Text = "Safes"
         Me.lbl_SafeCount.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1682,11 +1682,11 @@ Partial Class frmMain
         '
         Me.txt_SafeCount.BackColor = System.Drawing.SystemColors.Window
         Me.txt_SafeCount.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.txt_SafeCount.Location = New System.Drawing.Point(105, CMD_WRITE_SETTINGS)
+        Me.txt_SafeCount.Location = New System.Drawing.Point(105, 17)
         Me.txt_SafeCount.MaxLength = 3
         Me.txt_SafeCount.Name = "txt_SafeCount"
         Me.txt_SafeCount.ReadOnly = True
-        Me.txt_SafeCount.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeCount.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeCount.TabIndex = 0
         Me.txt_SafeCount.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
@@ -1703,7 +1703,7 @@ Partial Class frmMain
         Me.grpbox_Safe3.Cursor = System.Windows.Forms.Cursors.Default
         Me.grpbox_Safe3.Enabled = False
         Me.grpbox_Safe3.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.grpbox_Safe3.Location = New System.Drawing.Point(317, CMD_PC_ALARM)
+        Me.grpbox_Safe3.Location = New System.Drawing.Point(317, 19)
         Me.grpbox_Safe3.Name = "grpbox_Safe3"
         Me.grpbox_Safe3.Size = New System.Drawing.Size(103, 117)
         Me.grpbox_Safe3.TabIndex = 3
@@ -1728,7 +1728,7 @@ Partial Class frmMain
         Me.txt_SafeCloseDelay3.MaxLength = 3
         Me.txt_SafeCloseDelay3.Name = "txt_SafeCloseDelay3"
         Me.txt_SafeCloseDelay3.ReadOnly = True
-        Me.txt_SafeCloseDelay3.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeCloseDelay3.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeCloseDelay3.TabIndex = 6
         Me.txt_SafeCloseDelay3.TabStop = False
         Me.txt_SafeCloseDelay3.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
@@ -1751,7 +1751,7 @@ Partial Class frmMain
         Me.txt_SafeLockDelay3.MaxLength = 3
         Me.txt_SafeLockDelay3.Name = "txt_SafeLockDelay3"
         Me.txt_SafeLockDelay3.ReadOnly = True
-        Me.txt_SafeLockDelay3.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeLockDelay3.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeLockDelay3.TabIndex = 4
         Me.txt_SafeLockDelay3.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.txt_SafeLockDelay3.WordWrap = False
@@ -1761,7 +1761,7 @@ Partial Class frmMain
         Me.lbl_SafeImedDelay3.ForeColor = System.Drawing.SystemColors.ActiveCaption
         Me.lbl_SafeImedDelay3.Location = New System.Drawing.Point(8, 71)
         Me.lbl_SafeImedDelay3.Name = "lbl_SafeImedDelay3"
-        Me.lbl_SafeImedDelay3.Size = New System.Drawing.Size(54, CMD_PC_ALARM)
+        Me.lbl_SafeImedDelay3.Size = New System.Drawing.Size(54, 19)
         Me.lbl_SafeImedDelay3.TabIndex = 3
         Me.lbl_SafeImedDelay3.Text = "Imediately"
         Me.lbl_SafeImedDelay3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1774,16 +1774,16 @@ Partial Class frmMain
         Me.txt_SafeImedDelay3.MaxLength = 3
         Me.txt_SafeImedDelay3.Name = "txt_SafeImedDelay3"
         Me.txt_SafeImedDelay3.ReadOnly = True
-        Me.txt_SafeImedDelay3.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeImedDelay3.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeImedDelay3.TabIndex = 2
         Me.txt_SafeImedDelay3.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'lbl_SafeOpenDelay3
         '
         Me.lbl_SafeOpenDelay3.ForeColor = System.Drawing.SystemColors.ActiveCaption
-        Me.lbl_SafeOpenDelay3.Location = New System.Drawing.Point(8, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.lbl_SafeOpenDelay3.Location = New System.Drawing.Point(8, 22)
         Me.lbl_SafeOpenDelay3.Name = "lbl_SafeOpenDelay3"
-        Me.lbl_SafeOpenDelay3.Size = New System.Drawing.Size(46, CMD_PC_SAFE_OPEN)
+        Me.lbl_SafeOpenDelay3.Size = New System.Drawing.Size(46, 20)
         Me.lbl_SafeOpenDelay3.TabIndex = 1
         Me.lbl_SafeOpenDelay3.Text = "Open"
         Me.lbl_SafeOpenDelay3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1792,11 +1792,11 @@ Partial Class frmMain
         '
         Me.txt_SafeOpenDelay3.BackColor = System.Drawing.SystemColors.Window
         Me.txt_SafeOpenDelay3.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.txt_SafeOpenDelay3.Location = New System.Drawing.Point(62, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.txt_SafeOpenDelay3.Location = New System.Drawing.Point(62, 22)
         Me.txt_SafeOpenDelay3.MaxLength = 3
         Me.txt_SafeOpenDelay3.Name = "txt_SafeOpenDelay3"
         Me.txt_SafeOpenDelay3.ReadOnly = True
-        Me.txt_SafeOpenDelay3.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeOpenDelay3.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeOpenDelay3.TabIndex = 0
         Me.txt_SafeOpenDelay3.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
@@ -1813,7 +1813,7 @@ Partial Class frmMain
         Me.grpbox_Safe2.Cursor = System.Windows.Forms.Cursors.Default
         Me.grpbox_Safe2.Enabled = False
         Me.grpbox_Safe2.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.grpbox_Safe2.Location = New System.Drawing.Point(213, CMD_PC_ALARM)
+        Me.grpbox_Safe2.Location = New System.Drawing.Point(213, 19)
         Me.grpbox_Safe2.Name = "grpbox_Safe2"
         Me.grpbox_Safe2.Size = New System.Drawing.Size(103, 117)
         Me.grpbox_Safe2.TabIndex = 2
@@ -1838,7 +1838,7 @@ Partial Class frmMain
         Me.txt_SafeCloseDelay2.MaxLength = 3
         Me.txt_SafeCloseDelay2.Name = "txt_SafeCloseDelay2"
         Me.txt_SafeCloseDelay2.ReadOnly = True
-        Me.txt_SafeCloseDelay2.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeCloseDelay2.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeCloseDelay2.TabIndex = 6
         Me.txt_SafeCloseDelay2.TabStop = False
         Me.txt_SafeCloseDelay2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
@@ -1861,7 +1861,7 @@ Partial Class frmMain
         Me.txt_SafeLockDelay2.MaxLength = 3
         Me.txt_SafeLockDelay2.Name = "txt_SafeLockDelay2"
         Me.txt_SafeLockDelay2.ReadOnly = True
-        Me.txt_SafeLockDelay2.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeLockDelay2.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeLockDelay2.TabIndex = 4
         Me.txt_SafeLockDelay2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.txt_SafeLockDelay2.WordWrap = False
@@ -1871,7 +1871,7 @@ Partial Class frmMain
         Me.lbl_SafeImedDelay2.ForeColor = System.Drawing.SystemColors.ActiveCaption
         Me.lbl_SafeImedDelay2.Location = New System.Drawing.Point(8, 71)
         Me.lbl_SafeImedDelay2.Name = "lbl_SafeImedDelay2"
-        Me.lbl_SafeImedDelay2.Size = New System.Drawing.Size(54, CMD_PC_ALARM)
+        Me.lbl_SafeImedDelay2.Size = New System.Drawing.Size(54, 19)
         Me.lbl_SafeImedDelay2.TabIndex = 3
         Me.lbl_SafeImedDelay2.Text = "Imediately"
         Me.lbl_SafeImedDelay2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1884,16 +1884,16 @@ Partial Class frmMain
         Me.txt_SafeImedDelay2.MaxLength = 3
         Me.txt_SafeImedDelay2.Name = "txt_SafeImedDelay2"
         Me.txt_SafeImedDelay2.ReadOnly = True
-        Me.txt_SafeImedDelay2.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeImedDelay2.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeImedDelay2.TabIndex = 2
         Me.txt_SafeImedDelay2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'lbl_SafeOpenDelay2
         '
         Me.lbl_SafeOpenDelay2.ForeColor = System.Drawing.SystemColors.ActiveCaption
-        Me.lbl_SafeOpenDelay2.Location = New System.Drawing.Point(8, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.lbl_SafeOpenDelay2.Location = New System.Drawing.Point(8, 22)
         Me.lbl_SafeOpenDelay2.Name = "lbl_SafeOpenDelay2"
-        Me.lbl_SafeOpenDelay2.Size = New System.Drawing.Size(46, CMD_PC_SAFE_OPEN)
+        Me.lbl_SafeOpenDelay2.Size = New System.Drawing.Size(46, 20)
         Me.lbl_SafeOpenDelay2.TabIndex = 1
         Me.lbl_SafeOpenDelay2.Text = "Open"
         Me.lbl_SafeOpenDelay2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1902,11 +1902,11 @@ Partial Class frmMain
         '
         Me.txt_SafeOpenDelay2.BackColor = System.Drawing.SystemColors.Window
         Me.txt_SafeOpenDelay2.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.txt_SafeOpenDelay2.Location = New System.Drawing.Point(62, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.txt_SafeOpenDelay2.Location = New System.Drawing.Point(62, 22)
         Me.txt_SafeOpenDelay2.MaxLength = 3
         Me.txt_SafeOpenDelay2.Name = "txt_SafeOpenDelay2"
         Me.txt_SafeOpenDelay2.ReadOnly = True
-        Me.txt_SafeOpenDelay2.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeOpenDelay2.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeOpenDelay2.TabIndex = 0
         Me.txt_SafeOpenDelay2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
@@ -1923,7 +1923,7 @@ Partial Class frmMain
         Me.grpbox_Safe1.Cursor = System.Windows.Forms.Cursors.Default
         Me.grpbox_Safe1.Enabled = False
         Me.grpbox_Safe1.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.grpbox_Safe1.Location = New System.Drawing.Point(109, CMD_PC_ALARM)
+        Me.grpbox_Safe1.Location = New System.Drawing.Point(109, 19)
         Me.grpbox_Safe1.Name = "grpbox_Safe1"
         Me.grpbox_Safe1.Size = New System.Drawing.Size(103, 117)
         Me.grpbox_Safe1.TabIndex = 1
@@ -1948,7 +1948,7 @@ Partial Class frmMain
         Me.txt_SafeCloseDelay1.MaxLength = 3
         Me.txt_SafeCloseDelay1.Name = "txt_SafeCloseDelay1"
         Me.txt_SafeCloseDelay1.ReadOnly = True
-        Me.txt_SafeCloseDelay1.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeCloseDelay1.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeCloseDelay1.TabIndex = 6
         Me.txt_SafeCloseDelay1.TabStop = False
         Me.txt_SafeCloseDelay1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
@@ -1971,7 +1971,7 @@ Partial Class frmMain
         Me.txt_SafeLockDelay1.MaxLength = 3
         Me.txt_SafeLockDelay1.Name = "txt_SafeLockDelay1"
         Me.txt_SafeLockDelay1.ReadOnly = True
-        Me.txt_SafeLockDelay1.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeLockDelay1.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeLockDelay1.TabIndex = 4
         Me.txt_SafeLockDelay1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.txt_SafeLockDelay1.WordWrap = False
@@ -1981,7 +1981,7 @@ Partial Class frmMain
         Me.lbl_SafeImedDelay1.ForeColor = System.Drawing.SystemColors.ActiveCaption
         Me.lbl_SafeImedDelay1.Location = New System.Drawing.Point(8, 71)
         Me.lbl_SafeImedDelay1.Name = "lbl_SafeImedDelay1"
-        Me.lbl_SafeImedDelay1.Size = New System.Drawing.Size(54, CMD_PC_ALARM)
+        Me.lbl_SafeImedDelay1.Size = New System.Drawing.Size(54, 19)
         Me.lbl_SafeImedDelay1.TabIndex = 3
         Me.lbl_SafeImedDelay1.Text = "Imediately"
         Me.lbl_SafeImedDelay1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -1994,16 +1994,16 @@ Partial Class frmMain
         Me.txt_SafeImedDelay1.MaxLength = 3
         Me.txt_SafeImedDelay1.Name = "txt_SafeImedDelay1"
         Me.txt_SafeImedDelay1.ReadOnly = True
-        Me.txt_SafeImedDelay1.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeImedDelay1.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeImedDelay1.TabIndex = 2
         Me.txt_SafeImedDelay1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'lbl_SafeOpenDelay1
         '
         Me.lbl_SafeOpenDelay1.ForeColor = System.Drawing.SystemColors.ActiveCaption
-        Me.lbl_SafeOpenDelay1.Location = New System.Drawing.Point(8, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.lbl_SafeOpenDelay1.Location = New System.Drawing.Point(8, 22)
         Me.lbl_SafeOpenDelay1.Name = "lbl_SafeOpenDelay1"
-        Me.lbl_SafeOpenDelay1.Size = New System.Drawing.Size(46, CMD_PC_SAFE_OPEN)
+        Me.lbl_SafeOpenDelay1.Size = New System.Drawing.Size(46, 20)
         Me.lbl_SafeOpenDelay1.TabIndex = 1
         Me.lbl_SafeOpenDelay1.Text = "Open"
         Me.lbl_SafeOpenDelay1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2012,11 +2012,11 @@ Partial Class frmMain
         '
         Me.txt_SafeOpenDelay1.BackColor = System.Drawing.SystemColors.Window
         Me.txt_SafeOpenDelay1.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.txt_SafeOpenDelay1.Location = New System.Drawing.Point(62, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.txt_SafeOpenDelay1.Location = New System.Drawing.Point(62, 22)
         Me.txt_SafeOpenDelay1.MaxLength = 3
         Me.txt_SafeOpenDelay1.Name = "txt_SafeOpenDelay1"
         Me.txt_SafeOpenDelay1.ReadOnly = True
-        Me.txt_SafeOpenDelay1.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeOpenDelay1.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeOpenDelay1.TabIndex = 0
         Me.txt_SafeOpenDelay1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
@@ -2033,7 +2033,7 @@ Partial Class frmMain
         Me.grpbox_Safe0.Cursor = System.Windows.Forms.Cursors.Default
         Me.grpbox_Safe0.Enabled = False
         Me.grpbox_Safe0.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.grpbox_Safe0.Location = New System.Drawing.Point(5, CMD_PC_ALARM)
+        Me.grpbox_Safe0.Location = New System.Drawing.Point(5, 19)
         Me.grpbox_Safe0.Name = "grpbox_Safe0"
         Me.grpbox_Safe0.Size = New System.Drawing.Size(103, 117)
         Me.grpbox_Safe0.TabIndex = 0
@@ -2058,7 +2058,7 @@ Partial Class frmMain
         Me.txt_SafeCloseDelay0.MaxLength = 3
         Me.txt_SafeCloseDelay0.Name = "txt_SafeCloseDelay0"
         Me.txt_SafeCloseDelay0.ReadOnly = True
-        Me.txt_SafeCloseDelay0.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeCloseDelay0.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeCloseDelay0.TabIndex = 6
         Me.txt_SafeCloseDelay0.TabStop = False
         Me.txt_SafeCloseDelay0.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
@@ -2082,7 +2082,7 @@ Partial Class frmMain
         Me.txt_SafeLockDelay0.MaxLength = 3
         Me.txt_SafeLockDelay0.Name = "txt_SafeLockDelay0"
         Me.txt_SafeLockDelay0.ReadOnly = True
-        Me.txt_SafeLockDelay0.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeLockDelay0.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeLockDelay0.TabIndex = 4
         Me.txt_SafeLockDelay0.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.txt_SafeLockDelay0.WordWrap = False
@@ -2092,7 +2092,7 @@ Partial Class frmMain
         Me.lbl_SafeImedDelay0.ForeColor = System.Drawing.SystemColors.ActiveCaption
         Me.lbl_SafeImedDelay0.Location = New System.Drawing.Point(8, 71)
         Me.lbl_SafeImedDelay0.Name = "lbl_SafeImedDelay0"
-        Me.lbl_SafeImedDelay0.Size = New System.Drawing.Size(54, CMD_PC_ALARM)
+        Me.lbl_SafeImedDelay0.Size = New System.Drawing.Size(54, 19)
         Me.lbl_SafeImedDelay0.TabIndex = 3
         Me.lbl_SafeImedDelay0.Text = "Imediately"
         Me.lbl_SafeImedDelay0.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2105,16 +2105,16 @@ Partial Class frmMain
         Me.txt_SafeImedDelay0.MaxLength = 3
         Me.txt_SafeImedDelay0.Name = "txt_SafeImedDelay0"
         Me.txt_SafeImedDelay0.ReadOnly = True
-        Me.txt_SafeImedDelay0.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeImedDelay0.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeImedDelay0.TabIndex = 2
         Me.txt_SafeImedDelay0.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'lbl_SafeOpenDelay0
         '
         Me.lbl_SafeOpenDelay0.ForeColor = System.Drawing.SystemColors.ActiveCaption
-        Me.lbl_SafeOpenDelay0.Location = New System.Drawing.Point(8, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.lbl_SafeOpenDelay0.Location = New System.Drawing.Point(8, 22)
         Me.lbl_SafeOpenDelay0.Name = "lbl_SafeOpenDelay0"
-        Me.lbl_SafeOpenDelay0.Size = New System.Drawing.Size(46, CMD_PC_SAFE_OPEN)
+        Me.lbl_SafeOpenDelay0.Size = New System.Drawing.Size(46, 20)
         Me.lbl_SafeOpenDelay0.TabIndex = 1
         Me.lbl_SafeOpenDelay0.Text = "Open"
         Me.lbl_SafeOpenDelay0.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2123,11 +2123,11 @@ Partial Class frmMain
         '
         Me.txt_SafeOpenDelay0.BackColor = System.Drawing.SystemColors.Window
         Me.txt_SafeOpenDelay0.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.txt_SafeOpenDelay0.Location = New System.Drawing.Point(62, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.txt_SafeOpenDelay0.Location = New System.Drawing.Point(62, 22)
         Me.txt_SafeOpenDelay0.MaxLength = 3
         Me.txt_SafeOpenDelay0.Name = "txt_SafeOpenDelay0"
         Me.txt_SafeOpenDelay0.ReadOnly = True
-        Me.txt_SafeOpenDelay0.Size = New System.Drawing.Size(32, CMD_PC_SAFE_OPEN)
+        Me.txt_SafeOpenDelay0.Size = New System.Drawing.Size(32, 20)
         Me.txt_SafeOpenDelay0.TabIndex = 0
         Me.txt_SafeOpenDelay0.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
@@ -2154,20 +2154,20 @@ Partial Class frmMain
         Me.lbl_User.ForeColor = System.Drawing.Color.Salmon
         Me.lbl_User.Location = New System.Drawing.Point(48, 14)
         Me.lbl_User.Name = "lbl_User"
-        Me.lbl_User.Size = New System.Drawing.Size(163, CMD_PC_SAFE_OPEN)
-        Me.lbl_User.TabIndex = CMD_NACK
+        Me.lbl_User.Size = New System.Drawing.Size(163, 20)
+        Me.lbl_User.TabIndex = 26
         Me.lbl_User.Text = "Active user"
         Me.lbl_User.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'cmb_Select_User
         '
         Me.cmb_Select_User.FormattingEnabled = True
-        Me.cmb_Select_User.Location = New System.Drawing.Point(217, CMD_READ_STR_PUFFER_PAGE)
+        Me.cmb_Select_User.Location = New System.Drawing.Point(217, 12)
         Me.cmb_Select_User.MaxDropDownItems = 16
         Me.cmb_Select_User.MaxLength = 1
         Me.cmb_Select_User.Name = "cmb_Select_User"
-        Me.cmb_Select_User.Size = New System.Drawing.Size(35, CMD_PC_SAFE_IMED_OPEN)
-        Me.cmb_Select_User.TabIndex = CMD_SET_CODE
+        Me.cmb_Select_User.Size = New System.Drawing.Size(35, 21)
+        Me.cmb_Select_User.TabIndex = 25
         '
         'grpbox_NewPassword
         '
@@ -2175,19 +2175,19 @@ Partial Class frmMain
         Me.grpbox_NewPassword.Controls.Add(Me.cmd_NewPasword)
         Me.grpbox_NewPassword.Controls.Add(Me.txt_NewPassword2)
         Me.grpbox_NewPassword.Enabled = False
-        Me.grpbox_NewPassword.Location = New System.Drawing.Point(264, CMD_RQ_RESET)
+        Me.grpbox_NewPassword.Location = New System.Drawing.Point(264, 13)
         Me.grpbox_NewPassword.Name = "grpbox_NewPassword"
         Me.grpbox_NewPassword.Size = New System.Drawing.Size(145, 71)
-        Me.grpbox_NewPassword.TabIndex = CMD_SET_RIGHTS
+        Me.grpbox_NewPassword.TabIndex = 24
         Me.grpbox_NewPassword.TabStop = False
         Me.grpbox_NewPassword.Text = "New password"
         '
         'txt_NewPassword1
         '
-        Me.txt_NewPassword1.Location = New System.Drawing.Point(7, CMD_PC_ALARM)
+        Me.txt_NewPassword1.Location = New System.Drawing.Point(7, 19)
         Me.txt_NewPassword1.MaxLength = 8
         Me.txt_NewPassword1.Name = "txt_NewPassword1"
-        Me.txt_NewPassword1.Size = New System.Drawing.Size(77, CMD_PC_SAFE_OPEN)
+        Me.txt_NewPassword1.Size = New System.Drawing.Size(77, 20)
         Me.txt_NewPassword1.TabIndex = 2
         Me.txt_NewPassword1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.txt_NewPassword1.UseSystemPasswordChar = True
@@ -2196,7 +2196,7 @@ Partial Class frmMain
         '
         Me.cmd_NewPasword.Location = New System.Drawing.Point(90, 45)
         Me.cmd_NewPasword.Name = "cmd_NewPasword"
-        Me.cmd_NewPasword.Size = New System.Drawing.Size(49, CMD_PC_LOGIN)
+        Me.cmd_NewPasword.Size = New System.Drawing.Size(49, 23)
         Me.cmd_NewPasword.TabIndex = 1
         Me.cmd_NewPasword.Text = "Enter"
         Me.cmd_NewPasword.UseVisualStyleBackColor = True
@@ -2206,7 +2206,7 @@ Partial Class frmMain
         Me.txt_NewPassword2.Location = New System.Drawing.Point(7, 46)
         Me.txt_NewPassword2.MaxLength = 8
         Me.txt_NewPassword2.Name = "txt_NewPassword2"
-        Me.txt_NewPassword2.Size = New System.Drawing.Size(77, CMD_PC_SAFE_OPEN)
+        Me.txt_NewPassword2.Size = New System.Drawing.Size(77, 20)
         Me.txt_NewPassword2.TabIndex = 0
         Me.txt_NewPassword2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.txt_NewPassword2.UseSystemPasswordChar = True
@@ -2226,7 +2226,7 @@ Partial Class frmMain
         Me.grpbox_UserRights.Location = New System.Drawing.Point(6, 36)
         Me.grpbox_UserRights.Name = "grpbox_UserRights"
         Me.grpbox_UserRights.Size = New System.Drawing.Size(248, 48)
-        Me.grpbox_UserRights.TabIndex = CMD_PC_LOGIN
+        Me.grpbox_UserRights.TabIndex = 23
         Me.grpbox_UserRights.TabStop = False
         Me.grpbox_UserRights.Text = "User Rights"
         '
@@ -2234,9 +2234,9 @@ Partial Class frmMain
         '
         Me.cmd_Rights_Validation.AutoEllipsis = True
         Me.cmd_Rights_Validation.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
-        Me.cmd_Rights_Validation.Location = New System.Drawing.Point(7, CMD_PC_SAFE_IMED_OPEN)
+        Me.cmd_Rights_Validation.Location = New System.Drawing.Point(7, 21)
         Me.cmd_Rights_Validation.Name = "cmd_Rights_Validation"
-        Me.cmd_Rights_Validation.Size = New System.Drawing.Size(35, CMD_PC_LOGIN)
+        Me.cmd_Rights_Validation.Size = New System.Drawing.Size(35, 23)
         Me.cmd_Rights_Validation.TabIndex = 8
         Me.cmd_Rights_Validation.Text = ">>>"
         Me.cmd_Rights_Validation.UseVisualStyleBackColor = True
@@ -2244,9 +2244,9 @@ Partial Class frmMain
         'chk_Selected_Rights_S1
         '
         Me.chk_Selected_Rights_S1.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_Selected_Rights_S1.Location = New System.Drawing.Point(221, CMD_RQ_RESET)
+        Me.chk_Selected_Rights_S1.Location = New System.Drawing.Point(221, 13)
         Me.chk_Selected_Rights_S1.Name = "chk_Selected_Rights_S1"
-        Me.chk_Selected_Rights_S1.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_Selected_Rights_S1.Size = New System.Drawing.Size(25, 31)
         Me.chk_Selected_Rights_S1.TabIndex = 7
         Me.chk_Selected_Rights_S1.Text = "S1"
         Me.chk_Selected_Rights_S1.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -2256,9 +2256,9 @@ Partial Class frmMain
         'chk_Selected_Rights_S2
         '
         Me.chk_Selected_Rights_S2.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_Selected_Rights_S2.Location = New System.Drawing.Point(196, CMD_RQ_RESET)
+        Me.chk_Selected_Rights_S2.Location = New System.Drawing.Point(196, 13)
         Me.chk_Selected_Rights_S2.Name = "chk_Selected_Rights_S2"
-        Me.chk_Selected_Rights_S2.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_Selected_Rights_S2.Size = New System.Drawing.Size(25, 31)
         Me.chk_Selected_Rights_S2.TabIndex = 6
         Me.chk_Selected_Rights_S2.Text = "S2"
         Me.chk_Selected_Rights_S2.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -2268,9 +2268,9 @@ Partial Class frmMain
         'chk_Selected_Rights_S3
         '
         Me.chk_Selected_Rights_S3.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_Selected_Rights_S3.Location = New System.Drawing.Point(171, CMD_RQ_RESET)
+        Me.chk_Selected_Rights_S3.Location = New System.Drawing.Point(171, 13)
         Me.chk_Selected_Rights_S3.Name = "chk_Selected_Rights_S3"
-        Me.chk_Selected_Rights_S3.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_Selected_Rights_S3.Size = New System.Drawing.Size(25, 31)
         Me.chk_Selected_Rights_S3.TabIndex = 5
         Me.chk_Selected_Rights_S3.Text = "S3"
         Me.chk_Selected_Rights_S3.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -2280,9 +2280,9 @@ Partial Class frmMain
         'chk_Selected_Rights_S4
         '
         Me.chk_Selected_Rights_S4.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_Selected_Rights_S4.Location = New System.Drawing.Point(146, CMD_RQ_RESET)
+        Me.chk_Selected_Rights_S4.Location = New System.Drawing.Point(146, 13)
         Me.chk_Selected_Rights_S4.Name = "chk_Selected_Rights_S4"
-        Me.chk_Selected_Rights_S4.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_Selected_Rights_S4.Size = New System.Drawing.Size(25, 31)
         Me.chk_Selected_Rights_S4.TabIndex = 4
         Me.chk_Selected_Rights_S4.Text = "S4"
         Me.chk_Selected_Rights_S4.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -2292,9 +2292,9 @@ Partial Class frmMain
         'chk_Selected_Rights_A
         '
         Me.chk_Selected_Rights_A.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_Selected_Rights_A.Location = New System.Drawing.Point(121, CMD_RQ_RESET)
+        Me.chk_Selected_Rights_A.Location = New System.Drawing.Point(121, 13)
         Me.chk_Selected_Rights_A.Name = "chk_Selected_Rights_A"
-        Me.chk_Selected_Rights_A.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_Selected_Rights_A.Size = New System.Drawing.Size(25, 31)
         Me.chk_Selected_Rights_A.TabIndex = 3
         Me.chk_Selected_Rights_A.Text = "A"
         Me.chk_Selected_Rights_A.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -2304,9 +2304,9 @@ Partial Class frmMain
         'chk_Selected_Rights_P
         '
         Me.chk_Selected_Rights_P.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_Selected_Rights_P.Location = New System.Drawing.Point(96, CMD_RQ_RESET)
+        Me.chk_Selected_Rights_P.Location = New System.Drawing.Point(96, 13)
         Me.chk_Selected_Rights_P.Name = "chk_Selected_Rights_P"
-        Me.chk_Selected_Rights_P.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_Selected_Rights_P.Size = New System.Drawing.Size(25, 31)
         Me.chk_Selected_Rights_P.TabIndex = 2
         Me.chk_Selected_Rights_P.Text = "P"
         Me.chk_Selected_Rights_P.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -2316,9 +2316,9 @@ Partial Class frmMain
         'chk_Selected_Rights_B
         '
         Me.chk_Selected_Rights_B.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_Selected_Rights_B.Location = New System.Drawing.Point(71, CMD_RQ_RESET)
+        Me.chk_Selected_Rights_B.Location = New System.Drawing.Point(71, 13)
         Me.chk_Selected_Rights_B.Name = "chk_Selected_Rights_B"
-        Me.chk_Selected_Rights_B.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_Selected_Rights_B.Size = New System.Drawing.Size(25, 31)
         Me.chk_Selected_Rights_B.TabIndex = 1
         Me.chk_Selected_Rights_B.Text = "B"
         Me.chk_Selected_Rights_B.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -2328,9 +2328,9 @@ Partial Class frmMain
         'chk_Selected_Rights_I
         '
         Me.chk_Selected_Rights_I.CheckAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.chk_Selected_Rights_I.Location = New System.Drawing.Point(46, CMD_RQ_RESET)
+        Me.chk_Selected_Rights_I.Location = New System.Drawing.Point(46, 13)
         Me.chk_Selected_Rights_I.Name = "chk_Selected_Rights_I"
-        Me.chk_Selected_Rights_I.Size = New System.Drawing.Size(CMD_SET_CODE, 31)
+        Me.chk_Selected_Rights_I.Size = New System.Drawing.Size(25, 31)
         Me.chk_Selected_Rights_I.TabIndex = 0
         Me.chk_Selected_Rights_I.Text = "I"
         Me.chk_Selected_Rights_I.TextAlign = System.Drawing.ContentAlignment.TopCenter
@@ -2342,10 +2342,10 @@ Partial Class frmMain
         Me.cmd_Return_Setting.AutoEllipsis = True
         Me.cmd_Return_Setting.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.cmd_Return_Setting.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
-        Me.cmd_Return_Setting.Location = New System.Drawing.Point(7, CMD_RQ_RESET)
+        Me.cmd_Return_Setting.Location = New System.Drawing.Point(7, 13)
         Me.cmd_Return_Setting.Name = "cmd_Return_Setting"
-        Me.cmd_Return_Setting.Size = New System.Drawing.Size(35, CMD_PC_LOGIN)
-        Me.cmd_Return_Setting.TabIndex = CMD_PC_CLEAR_OPEN_FLOW
+        Me.cmd_Return_Setting.Size = New System.Drawing.Size(35, 23)
+        Me.cmd_Return_Setting.TabIndex = 22
         Me.cmd_Return_Setting.Text = "<<<"
         Me.cmd_Return_Setting.UseVisualStyleBackColor = True
         '
@@ -2359,8 +2359,8 @@ Partial Class frmMain
         Me.StatusStrip1.Location = New System.Drawing.Point(0, 473)
         Me.StatusStrip1.Name = "StatusStrip1"
         Me.StatusStrip1.ShowItemToolTips = True
-        Me.StatusStrip1.Size = New System.Drawing.Size(443, CMD_PC_CLEAR_OPEN_FLOW)
-        Me.StatusStrip1.TabIndex = CMD_SET_RIGHTS
+        Me.StatusStrip1.Size = New System.Drawing.Size(443, 22)
+        Me.StatusStrip1.TabIndex = 24
         Me.StatusStrip1.Text = "StatusStrip1"
         '
         'ToolStripDropDownButton1
@@ -2370,7 +2370,7 @@ Partial Class frmMain
         Me.ToolStripDropDownButton1.Image = CType(resources.GetObject("ToolStripDropDownButton1.Image"), System.Drawing.Image)
         Me.ToolStripDropDownButton1.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.ToolStripDropDownButton1.Name = "ToolStripDropDownButton1"
-        Me.ToolStripDropDownButton1.Size = New System.Drawing.Size(29, CMD_PC_SAFE_OPEN)
+        Me.ToolStripDropDownButton1.Size = New System.Drawing.Size(29, 20)
         Me.ToolStripDropDownButton1.Text = "Settings"
         Me.ToolStripDropDownButton1.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
         '
@@ -2378,30 +2378,30 @@ Partial Class frmMain
         '
         Me.Menu_CommPort.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cmb_CommPort})
         Me.Menu_CommPort.Name = "Menu_CommPort"
-        Me.Menu_CommPort.Size = New System.Drawing.Size(134, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.Menu_CommPort.Size = New System.Drawing.Size(134, 22)
         Me.Menu_CommPort.Text = "CommPort"
         '
         'cmb_CommPort
         '
         Me.cmb_CommPort.Name = "cmb_CommPort"
-        Me.cmb_CommPort.Size = New System.Drawing.Size(121, CMD_PC_SAFE_IMED_OPEN)
+        Me.cmb_CommPort.Size = New System.Drawing.Size(121, 21)
         '
         'Menu_Languages
         '
         Me.Menu_Languages.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cmb_Language})
         Me.Menu_Languages.Name = "Menu_Languages"
-        Me.Menu_Languages.Size = New System.Drawing.Size(134, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.Menu_Languages.Size = New System.Drawing.Size(134, 22)
         Me.Menu_Languages.Text = "Language"
         '
         'cmb_Language
         '
         Me.cmb_Language.Name = "cmb_Language"
-        Me.cmb_Language.Size = New System.Drawing.Size(121, CMD_PC_SAFE_IMED_OPEN)
+        Me.cmb_Language.Size = New System.Drawing.Size(121, 21)
         '
         'Menu_Refresh
         '
         Me.Menu_Refresh.Name = "Menu_Refresh"
-        Me.Menu_Refresh.Size = New System.Drawing.Size(134, CMD_PC_CLEAR_OPEN_FLOW)
+        Me.Menu_Refresh.Size = New System.Drawing.Size(134, 22)
         Me.Menu_Refresh.Text = "Refresh"
         Me.Menu_Refresh.Visible = False
         '
@@ -2409,14 +2409,14 @@ Partial Class frmMain
         '
         Me.lbl_CommPort.Image = My.Resources.Resources.CommPort
         Me.lbl_CommPort.Name = "lbl_CommPort"
-        Me.lbl_CommPort.Size = New System.Drawing.Size(16, CMD_WRITE_SETTINGS)
+        Me.lbl_CommPort.Size = New System.Drawing.Size(16, 17)
         '
         'lbl_Status_Message
         '
         Me.lbl_Status_Message.AutoSize = False
         Me.lbl_Status_Message.ForeColor = System.Drawing.SystemColors.ActiveCaption
         Me.lbl_Status_Message.Name = "lbl_Status_Message"
-        Me.lbl_Status_Message.Size = New System.Drawing.Size(255, CMD_WRITE_SETTINGS)
+        Me.lbl_Status_Message.Size = New System.Drawing.Size(255, 17)
         Me.lbl_Status_Message.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'ToolStripProgressBar1
@@ -2428,14 +2428,14 @@ Partial Class frmMain
         'lbl_RxT
         '
         Me.lbl_RxT.Name = "lbl_RxT"
-        Me.lbl_RxT.Size = New System.Drawing.Size(CMD_PC_SAFE_OPEN, CMD_WRITE_SETTINGS)
+        Me.lbl_RxT.Size = New System.Drawing.Size(20, 17)
         Me.lbl_RxT.Text = "Rx"
         Me.lbl_RxT.Visible = False
         '
         'lbl_TxT
         '
         Me.lbl_TxT.Name = "lbl_TxT"
-        Me.lbl_TxT.Size = New System.Drawing.Size(CMD_PC_ALARM, CMD_WRITE_SETTINGS)
+        Me.lbl_TxT.Size = New System.Drawing.Size(19, 17)
         Me.lbl_TxT.Text = "Tx"
         Me.lbl_TxT.Visible = False
         '
@@ -2445,9 +2445,9 @@ Partial Class frmMain
         Me.PictureBox1.InitialImage = My.Resources.Resources.Dorrafen_M
         Me.PictureBox1.Location = New System.Drawing.Point(3, 424)
         Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(435, ACK_TIME)
+        Me.PictureBox1.Size = New System.Drawing.Size(435, 50)
         Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
-        Me.PictureBox1.TabIndex = CMD_SET_CODE
+        Me.PictureBox1.TabIndex = 25
         Me.PictureBox1.TabStop = False
         '
         'GetConnect_Timer

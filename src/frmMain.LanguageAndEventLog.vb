@@ -127,7 +127,7 @@ Partial Public Class frmMain
         lbl_SafeCount.Text = LanguageString(48, LCID_)
         lbl_MinCodeLenght.Text = LanguageString(49, LCID_)
 
-        lbl_AlarmCode.Text = LanguageString(ACK_TIME, LCID_)
+        lbl_AlarmCode.Text = LanguageString(50, LCID_)
         lbl_AlarmTime.Text = LanguageString(51, LCID_)
         lbl_OpenTime.Text = LanguageString(52, LCID_)
         lbl_ExtAlarm.Text = LanguageString(53, LCID_)
@@ -143,8 +143,8 @@ Partial Public Class frmMain
 
         cmd_Validation.Text = LanguageString(65, LCID_)
         cmd_settings_load.Text = LanguageString(32, LCID_)
-        cmd_settings_save.Text = LanguageString(CMD_PC_LOGIN, LCID_)
-        cmd_settings_read.Text = LanguageString(CMD_PC_CLEAR_OPEN_FLOW, LCID_)
+        cmd_settings_save.Text = LanguageString(23, LCID_)
+        cmd_settings_read.Text = LanguageString(22, LCID_)
         cmd_RestoreSettings.Text = LanguageString(68, LCID_)
         cmd_FirmWareDownLoad.Text = LanguageString(72, LCID_)
 
@@ -159,22 +159,22 @@ Partial Public Class frmMain
         cmd_DownLoad_Str_Table.Text = LanguageString(30, LCID_)
         cmd_LoadFromFile.Text = LanguageString(32, LCID_)
         cmd_Restore_Str_Table.Text = LanguageString(31, LCID_)
-        cmd_SaveToFile.Text = LanguageString(CMD_PC_LOGIN, LCID_)
-        cmd_Read_Str_Table.Text = LanguageString(CMD_PC_CLEAR_OPEN_FLOW, LCID_)
+        cmd_SaveToFile.Text = LanguageString(23, LCID_)
+        cmd_Read_Str_Table.Text = LanguageString(22, LCID_)
 
-        tab_languages.Text = LanguageString(CMD_SET_CODE, LCID_)
-        gprbox_languages.Text = LanguageString(CMD_NACK, LCID_)
+        tab_languages.Text = LanguageString(25, LCID_)
+        gprbox_languages.Text = LanguageString(26, LCID_)
 
         grpbox_TotalRecords.Text = LanguageString(38, LCID_)
         grpbox_Records.Text = LanguageString(39, LCID_)
-        cmd_read_SafeLogg.Text = LanguageString(CMD_PC_CLEAR_OPEN_FLOW, LCID_)
-        cmd_SaveLogg.Text = LanguageString(CMD_PC_LOGIN, LCID_)
-        tab_safelog.Text = LanguageString(CMD_PC_SAFE_IMED_OPEN, LCID_)
-        Grpbox_SafeLogg.Text = LanguageString(CMD_PC_SAFE_OPEN, LCID_)
-        DataGridView_SafeLogg.Columns(1).HeaderText = LanguageString(CMD_WRITE_SETTINGS, LCID_)
+        cmd_read_SafeLogg.Text = LanguageString(22, LCID_)
+        cmd_SaveLogg.Text = LanguageString(23, LCID_)
+        tab_safelog.Text = LanguageString(21, LCID_)
+        Grpbox_SafeLogg.Text = LanguageString(20, LCID_)
+        DataGridView_SafeLogg.Columns(1).HeaderText = LanguageString(17, LCID_)
         DataGridView_SafeLogg.Columns(2).HeaderText = LanguageString(16, LCID_)
         DataGridView_SafeLogg.Columns(3).HeaderText = LanguageString(18, LCID_)
-        DataGridView_SafeLogg.Columns(4).HeaderText = LanguageString(CMD_PC_ALARM, LCID_)
+        DataGridView_SafeLogg.Columns(4).HeaderText = LanguageString(19, LCID_)
 
         tab_syslog.Text = LanguageString(101, LCID_)
 
@@ -420,13 +420,13 @@ Partial Public Class frmMain
 
             'Check data packet crc8
             crc8 = 0
-            For i = 0 To CMD_WRITE_FIRM_PAGE256
+            For i = 0 To 15
                 If recived_data(cur_pointer * 16 + i) <> &HFF Then Exit For
             Next
-            ' A slot counts as blank when no byte before index CMD_WRITE_FIRM_PAGE256 differs from
+            ' A slot counts as blank when no byte before index 15 differs from
             ' &HFF. Blank slots get no row and no number, and the wrap check still runs so a blank
             ' last slot cannot end the scan early.
-            If i >= CMD_WRITE_FIRM_PAGE256 Then
+            If i >= 15 Then
                 'No record
                 cur_pointer = cur_pointer + 1
                 ' Continue Do jumps to the Loop While test, so the wrap here must match the one at
@@ -435,12 +435,12 @@ Partial Public Class frmMain
                 Continue Do
             End If
 
-            For i = 0 To CMD_WRITE_FIRM_PAGE256
+            For i = 0 To 15
                 DoCrc8(recived_data(cur_pointer * 16 + i))
             Next
 
             ' crc8 starts at 0 and takes every byte of the record up to and including index
-            ' CMD_WRITE_FIRM_PAGE256, so a record that checks out leaves it at 0. A failed record
+            ' 15, so a record that checks out leaves it at 0. A failed record
             ' is still numbered and listed, with "---" in every field.
             If crc8 <> 0 Then
                 strData(1) = "---"
@@ -502,7 +502,7 @@ Partial Public Class frmMain
                         raw_data = sec_data(1) * 256
                         raw_data = raw_data + Int(sec_data(0))
 
-                        strData(4) = CStr(DateSerial(raw_data, recived_data(cur_pointer * 16 + 9), recived_data(cur_pointer * 16 + CMD_SEND_SETTINGS))) + " " + CStr(TimeSerial(recived_data(cur_pointer * 16 + CMD_RESTR_STR_TABLE), recived_data(cur_pointer * 16 + CMD_READ_STR_PUFFER_PAGE), recived_data(cur_pointer * 16 + CMD_RQ_RESET)))
+                        strData(4) = CStr(DateSerial(raw_data, recived_data(cur_pointer * 16 + 9), recived_data(cur_pointer * 16 + 10))) + " " + CStr(TimeSerial(recived_data(cur_pointer * 16 + 11), recived_data(cur_pointer * 16 + 12), recived_data(cur_pointer * 16 + 13)))
 
                     Case 21, 37, 38, 39
                         strData(4) = LanguageString(16, LCID_) + ": " + recived_data(cur_pointer * 16 + 6).ToString
@@ -512,32 +512,32 @@ Partial Public Class frmMain
                         ' Values 0..4 are shown as a number, and anything from 5 up is shown as
                         ' "M".
                         If recived_data(cur_pointer * 16 + 6) < 5 Then
-                            strData(4) = LanguageString(CMD_RQ_RESET, LCID_) + ": " + recived_data(cur_pointer * 16 + 6).ToString
+                            strData(4) = LanguageString(13, LCID_) + ": " + recived_data(cur_pointer * 16 + 6).ToString
                         Else
-                            strData(4) = LanguageString(CMD_RQ_RESET, LCID_) + ": M"
+                            strData(4) = LanguageString(13, LCID_) + ": M"
                         End If
 
                     Case 14
-                        sec_data(0) = recived_data(cur_pointer * 16 + CMD_RESTR_STR_TABLE)
-                        sec_data(1) = recived_data(cur_pointer * 16 + CMD_READ_STR_PUFFER_PAGE)
+                        sec_data(0) = recived_data(cur_pointer * 16 + 11)
+                        sec_data(1) = recived_data(cur_pointer * 16 + 12)
 
                         raw_data = sec_data(1) * 256
                         raw_data = raw_data + Int(sec_data(0))
 
-                        strData(4) = LanguageString(CMD_RQ_RESET, LCID_) + ": " + recived_data(cur_pointer * 16 + 6).ToString + ", " + LanguageString(CMD_READ_STR_PUFFER_PAGE, LCID_) + " " + LanguageString(14, LCID_) + ": " + raw_data.ToString("0000") + " ; "
+                        strData(4) = LanguageString(13, LCID_) + ": " + recived_data(cur_pointer * 16 + 6).ToString + ", " + LanguageString(12, LCID_) + " " + LanguageString(14, LCID_) + ": " + raw_data.ToString("0000") + " ; "
 
                         sec_data(0) = recived_data(cur_pointer * 16 + 7)
                         sec_data(1) = recived_data(cur_pointer * 16 + 8)
                         sec_data(2) = recived_data(cur_pointer * 16 + 9)
-                        sec_data(3) = recived_data(cur_pointer * 16 + CMD_SEND_SETTINGS)
+                        sec_data(3) = recived_data(cur_pointer * 16 + 10)
 
-                        ' Bytes 7, 8, 9 and the one at offset CMD_SEND_SETTINGS form a
+                        ' Bytes 7, 8, 9 and the one at offset 10 form a
                         ' little-endian 32-bit value.
                         raw_data = sec_data(3) * 16777216
                         raw_data = raw_data + sec_data(2) * 65536
                         raw_data = raw_data + sec_data(1) * 256
                         raw_data = raw_data + Int(sec_data(0))
-                        strData(4) = strData(4) + LanguageString(CMD_WRITE_FIRM_PAGE256, LCID_) + ": " + raw_data.ToString("0000")
+                        strData(4) = strData(4) + LanguageString(15, LCID_) + ": " + raw_data.ToString("0000")
 
                     Case 23, 24, 25, 26, 28
                         strData(4) = "PC"

@@ -262,7 +262,7 @@ Partial Public Class frmMain
         Dim pack_len As UInteger
         Dim total_len As UShort = 1
 
-        lbl_Status_Message.Text = LanguageString(SRT_TABLE_LINE, LCID_)
+        lbl_Status_Message.Text = LanguageString(67, LCID_)
         ToolStripProgressBar1.Maximum = total_len
         ToolStripProgressBar1.Value = 0
         ToolStripProgressBar1.Visible = True

@@ -339,7 +339,7 @@ Partial Public Class frmMain
         txt_AlarmTime.BackColor = mark_color
         ' Shows ten times the stored value: an Output_Time of 5 displays as 50, so the allowed
         ' 3 to 99 shows as 30 to 990.
-        txt_OpenTime.Text = (CMD_SEND_SETTINGS * Settings.Open_Time).ToString
+        txt_OpenTime.Text = (10 * Settings.Open_Time).ToString
         txt_OpenTime.BackColor = mark_color
         txt_SafeCount.Text = Settings.Safe_Count.ToString
         txt_SafeCount.BackColor = mark_color

@@ -271,7 +271,7 @@ Partial Public Class frmMain
         Dim page_end As UInt16 = 18
         Dim tx_data(PAGE_SIZE_1 - 1) As Byte
 
-        lbl_Status_Message.Text = LanguageString(CMD_SET_TIME, LCID_)
+        lbl_Status_Message.Text = LanguageString(27, LCID_)
         ToolStripProgressBar1.Maximum = page_end - 1
         ToolStripProgressBar1.Value = 0
         ToolStripProgressBar1.Visible = True
@@ -279,7 +279,7 @@ Partial Public Class frmMain
         lbl_TxT.Visible = True
 
         For pageIndex = 0 To page_end - 1
-            ' Timeout timer CMD_PC_EXIT 
+            ' Timeout timer
             CommPort_Free_Timer.Stop()
             CommPort_Free_Timer.Interval = CommPort_Free_Time_Setting * 1000
             CommPort_Free_Flag = False
@@ -349,7 +349,7 @@ Partial Public Class frmMain
             comm_Str = CMD_READ_STR_PUFFER_PAGE
             ReDim recived_data(-1)
             For pageIndex = 0 To page_end - 1
-                ' Timeout timer CMD_PC_EXIT 
+                ' Timeout timer
                 CommPort_Free_Timer.Stop()
                 CommPort_Free_Timer.Interval = CommPort_Free_Time_Setting * 1000
                 CommPort_Free_Flag = False
@@ -442,7 +442,7 @@ Partial Public Class frmMain
         cmd_SaveToFile.Enabled = False
         cmd_DownLoad_Str_Table.Enabled = False
 
-        lbl_Status_Message.Text = LanguageString(CMD_PC_EXIT, LCID_)
+        lbl_Status_Message.Text = LanguageString(28, LCID_)
         ToolStripProgressBar1.Maximum = page_end - 1
         ToolStripProgressBar1.Value = 0
         ToolStripProgressBar1.Visible = True
@@ -450,7 +450,7 @@ Partial Public Class frmMain
         lbl_TxT.Visible = True
 
         For pageIndex = 0 To page_end - 1
-            ' Timeout timer CMD_PC_EXIT 
+            ' Timeout timer
             CommPort_Free_Timer.Stop()
             CommPort_Free_Timer.Interval = CommPort_Free_Time_Setting * 1000
             CommPort_Free_Flag = False
