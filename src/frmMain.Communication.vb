@@ -354,16 +354,16 @@ Partial Public Class frmMain
             PacketPointer = data(7) + (data(6) * 256)
 
             Select Case data(5)
-                Case 9 'status
+                Case CMD_READ_STATUS_PAGE
                     ReDim Preserve recived_data(STATUS_PAGE_SIZE - 1)
                     System.Buffer.BlockCopy(data, 8, recived_data, 0, STATUS_PAGE_SIZE)
                     Call Proccess_Status(recived_data)
 
-                Case 3, 12, 2, 7 'memória olvasas
+                Case CMD_READ_STR_TABLE_PAGE, CMD_READ_STR_PUFFER_PAGE, CMD_READ_FIRM_PAGE256, CMD_READ_LOGG_PAGE 'memória olvasas
                     ReDim Preserve recived_data((recived_data.Length - 1) + PAGE_SIZE)
                     System.Buffer.BlockCopy(data, 8, recived_data, recived_data.Length - PAGE_SIZE, PAGE_SIZE)
 
-                Case 26
+                Case CMD_NACK
                     N_Ack_Flag = True 'N_Ack rakötése * Flagre -> ProgressBarTimer  levezetésnél figyelemebe kell venni
             End Select
         Else

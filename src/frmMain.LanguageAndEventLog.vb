@@ -589,7 +589,7 @@ Partial Public Class frmMain
         If CommPort_Free_Flag = False Then Exit Sub
         If Confirm(Me.btn_Record_Reset) = False Then Exit Sub
 
-        Dim frame_length As UInt16 = 14
+        Dim frame_length As UInt16 = LEN_ACK
         Dim data(15) As Byte
 
         ' Command &HE0 with a 16-byte zero payload.
@@ -604,7 +604,7 @@ Partial Public Class frmMain
         sw.Start()
         ' Busy-waits 50 ms for the reply while still pumping UI messages, so other handlers can
         ' run during the wait.
-        Do While sw.ElapsedMilliseconds < 50 ' wait 50ms
+        Do While sw.ElapsedMilliseconds < ACK_TIME ' wait 50ms
             System.Windows.Forms.Application.DoEvents()
         Loop
         sw.Stop()

@@ -82,7 +82,7 @@ Partial Public Class frmMain
             ' This gives 4608 zeroed bytes and drops any earlier table. Each row takes 68 bytes as
             ' four 17-byte fields at offsets 0, 17, 34 and 51. The 17th byte of each field is
             ' never written here, so it stays zero as the terminator.
-            ReDim str_table_data(4607)
+            ReDim str_table_data(PAGE_SIZE * STR_TABLE_PAGES - 1)
             Do While ((_sr.Peek() >= 0) And (DataGridView1.RowCount < SRT_TABLE_LINE))
                 sor = _sr.ReadLine
                 db_str = sor.Split(","c)
@@ -195,7 +195,7 @@ Partial Public Class frmMain
         TabControl1.Enabled = False
 
         ' The frame buffer holds PAGE_SIZE + 15 bytes, indexes 0 to 270.
-        Dim FrameSending(PAGE_SIZE + 14) As Byte
+        Dim FrameSending(PAGE_SIZE + LEN_ACK) As Byte
         Dim command As Byte = CMD_READ_LOGG_PAGE
         recived_data = New Byte() {}
         ' Init Event Logg
@@ -227,7 +227,7 @@ Partial Public Class frmMain
             Do
                 Dim watch = New Stopwatch()
                 watch.Start()
-                While watch.ElapsedMilliseconds < 50 'if a longer
+                While watch.ElapsedMilliseconds < ACK_TIME 'if a longer
                     Application.DoEvents()      ' value is needed
                 End While
                 watch.Stop()
@@ -243,7 +243,7 @@ Partial Public Class frmMain
                 watch.Start()
                 ' The device gets 980 ms to answer before the reply is read. DoEvents keeps the
                 ' form responsive during the wait.
-                While watch.ElapsedMilliseconds < 980 'if a longer
+                While watch.ElapsedMilliseconds < PAGE_RW_TIME 'if a longer
                     Application.DoEvents()      ' value is needed
                 End While
                 watch.Stop()
@@ -251,7 +251,7 @@ Partial Public Class frmMain
                 LoggerWrite(Color.Yellow, "Send command:", "CMD_READ_LOGG_PAGE = " + (start_page_num + 1).ToString + " / " + logg_pages.ToString + " / repeat: " + CStr(My.Settings.ActionRepeatNumber - cmd_repeat_counter))
 
                 Try
-                    FrameSending = GetSerialData(269 + 1)
+                    FrameSending = GetSerialData(LEN_LOGG_PAGE)
                 Catch ex As Exception
                     LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " + CStr(My.Settings.ActionRepeatNumber - cmd_repeat_counter))
                 End Try
@@ -279,13 +279,13 @@ Partial Public Class frmMain
             If start_page <> end_page Then
                 ' This wrap test has to run before the check below. idopont_jav, set here, stops
                 ' end_page_num from being pushed back to 1023 on the pages after the wrap.
-                If (start_page > end_page) And (start_page_num = 1023) Then
+                If (start_page > end_page) And (start_page_num = MAX_LOGGPAGES - 1) Then
                     ' Set to -1 so the increment below makes the next page 0.
                     start_page_num = -1
                     end_page_num = end_page
                     idopont_jav = True
                 End If
-                If (start_page > end_page) And (idopont_jav = False) Then end_page_num = 1023
+                If (start_page > end_page) And (idopont_jav = False) Then end_page_num = MAX_LOGGPAGES - 1
             End If
 
             start_page_num = start_page_num + 1
@@ -545,7 +545,7 @@ Partial Public Class frmMain
         Dim datagram_len As UInt16
         Dim reciving_data As Byte()
 
-        datagram_len = 14
+        datagram_len = LEN_ACK
         Dim FrameSending As Byte()
         ReDim FrameSending(15)
 
@@ -555,7 +555,7 @@ Partial Public Class frmMain
         ReDim reciving_data(datagram_len)
         Dim watchs = New Stopwatch()
         watchs.Start()
-        While watchs.ElapsedMilliseconds < 50 'if a longer
+        While watchs.ElapsedMilliseconds < ACK_TIME 'if a longer
             Application.DoEvents()      ' value is needed
         End While
         watchs.Stop()
@@ -581,7 +581,7 @@ Partial Public Class frmMain
         Dim datagram_len As UInt16
         Dim reciving_data As Byte()
 
-        datagram_len = 14
+        datagram_len = LEN_ACK
         Dim FrameSending As Byte()
         ReDim FrameSending(15)
 
@@ -591,7 +591,7 @@ Partial Public Class frmMain
         ReDim reciving_data(datagram_len)
         Dim watchs = New Stopwatch()
         watchs.Start()
-        While watchs.ElapsedMilliseconds < 50 'if a longer
+        While watchs.ElapsedMilliseconds < ACK_TIME 'if a longer
             Application.DoEvents()      ' value is needed
         End While
         watchs.Stop()
@@ -752,7 +752,7 @@ Partial Public Class frmMain
 
             Dim watch = New Stopwatch()
             watch.Start()
-            While watch.ElapsedMilliseconds < 50 'if a longer
+            While watch.ElapsedMilliseconds < ACK_TIME 'if a longer
                 Application.DoEvents()      ' value is needed
             End While
             watch.Stop()
@@ -766,7 +766,7 @@ Partial Public Class frmMain
             If Send_Okay = False Then Exit Do
 
             watch.Start()
-            While watch.ElapsedMilliseconds < 400 'if a longer
+            While watch.ElapsedMilliseconds < STATUS_PAGE_READ_TIME 'if a longer
                 Application.DoEvents()      ' value is needed
             End While
             watch.Stop()

@@ -66,7 +66,7 @@ Partial Public Class frmMain
             TSWX.Start()
             ' This is a 50 ms pause that keeps the UI responsive. DoEvents lets timer ticks and
             ' clicks run inside this loop.
-            While TSWX.ElapsedMilliseconds < 50
+            While TSWX.ElapsedMilliseconds < ACK_TIME
                 Application.DoEvents()
             End While
             TSWX.Stop()
@@ -82,7 +82,7 @@ Partial Public Class frmMain
             End If
 
             TSWX.Start()
-            While TSWX.ElapsedMilliseconds < 50
+            While TSWX.ElapsedMilliseconds < ACK_TIME
                 Application.DoEvents()
             End While
             TSWX.Stop()
@@ -90,7 +90,7 @@ Partial Public Class frmMain
             Try
                 ' A failed read is swallowed. AckData then keeps its previous contents, which are
                 ' empty on the first attempt, so RecivingProccess sees no acknowledgement.
-                AckData = GetSerialData(14)
+                AckData = GetSerialData(LEN_ACK)
             Catch ex As Exception
             End Try
 
@@ -151,7 +151,7 @@ Partial Public Class frmMain
 
                 Dim TSWX As New Stopwatch
                 TSWX.Start()
-                While TSWX.ElapsedMilliseconds < 50
+                While TSWX.ElapsedMilliseconds < ACK_TIME
                     Application.DoEvents()
                 End While
                 TSWX.Stop()
@@ -168,7 +168,7 @@ Partial Public Class frmMain
                 End If
 
                 TSWX.Start()
-                While TSWX.ElapsedMilliseconds < 50
+                While TSWX.ElapsedMilliseconds < ACK_TIME
                     Application.DoEvents()
                 End While
                 TSWX.Stop()
@@ -297,7 +297,7 @@ Partial Public Class frmMain
 
             Dim TSWX As New Stopwatch
             TSWX.Start()
-            While TSWX.ElapsedMilliseconds < 50
+            While TSWX.ElapsedMilliseconds < ACK_TIME
                 Application.DoEvents()
             End While
             TSWX.Stop()
@@ -312,13 +312,13 @@ Partial Public Class frmMain
             End If
 
             TSWX.Start()
-            While TSWX.ElapsedMilliseconds < 50
+            While TSWX.ElapsedMilliseconds < ACK_TIME
                 Application.DoEvents()
             End While
             TSWX.Stop()
 
             Try
-                AckData = GetSerialData(14)
+                AckData = GetSerialData(LEN_ACK)
             Catch ex As Exception
 
             End Try
@@ -343,20 +343,19 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cmd_G_Reset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_G_Reset.Click
-        Dim size As UInt16 = 14
+        Dim size As UInt16 = LEN_ACK
         Dim data(&HF) As Byte
         Dim ACKbytes() As Byte
 
-        ' &H8 is the same value as CMD_GENERAL_RESET. There are no retries here: a single read
-        ' decides the result.
-        SendCommPort(SetPacket_DevMes(0, 1, &HE0, &H8, 0, 0, 0, data))
+        ' There are no retries here: a single read decides the result.
+        SendCommPort(SetPacket_DevMes(0, 1, &HE0, CMD_GENERAL_RESET, 0, 0, 0, data))
         LoggerWrite(Color.Yellow, "Send command:", "CMD_GENERAL_RESET")
 
         ReDim ACKbytes(size)
         ' small delay
         Dim TSWX As New Stopwatch
         TSWX.Start()
-        While TSWX.ElapsedMilliseconds < 50
+        While TSWX.ElapsedMilliseconds < ACK_TIME
             Application.DoEvents()
         End While
         TSWX.Stop()
@@ -373,20 +372,19 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub btn_Total_Reset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Total_Reset.Click
-        Dim size As UInt16 = 14
+        Dim size As UInt16 = LEN_ACK
         Dim data(&HF) As Byte
         Dim ACKbytes() As Byte
 
-        ' &H8 is the same value as CMD_GENERAL_RESET. There are no retries here: a single read
-        ' decides the result.
-        SendCommPort(SetPacket_DevMes(0, 1, &HE0, &H8, 0, 0, 0, data))
+        ' There are no retries here: a single read decides the result.
+        SendCommPort(SetPacket_DevMes(0, 1, &HE0, CMD_GENERAL_RESET, 0, 0, 0, data))
         LoggerWrite(Color.Yellow, "Send command:", "CMD_GENERAL_RESET")
 
         ReDim ACKbytes(size)
         ' small delay
         Dim TSWX As New Stopwatch
         TSWX.Start()
-        While TSWX.ElapsedMilliseconds < 50
+        While TSWX.ElapsedMilliseconds < ACK_TIME
             Application.DoEvents()
         End While
         TSWX.Stop()

@@ -80,7 +80,7 @@ Partial Public Class frmMain
                 Do
                     Dim _TimeOut As New Stopwatch
                     _TimeOut.Start()
-                    Do Until _TimeOut.ElapsedMilliseconds >= 50
+                    Do Until _TimeOut.ElapsedMilliseconds >= ACK_TIME
                         Application.DoEvents()
                     Loop
                     _TimeOut.Stop()
@@ -93,12 +93,12 @@ Partial Public Class frmMain
                     End If
 
                     _TimeOut.Restart()
-                    Do Until _TimeOut.ElapsedMilliseconds >= 50
+                    Do Until _TimeOut.ElapsedMilliseconds >= ACK_TIME
                         Application.DoEvents()
                     Loop
                     _TimeOut.Stop()
                     Try
-                        _serialdata = GetSerialData(14)
+                        _serialdata = GetSerialData(LEN_ACK)
                     Catch ex As Exception
                     End Try
                     _repeat -= 1
@@ -260,7 +260,7 @@ Partial Public Class frmMain
         Do
             Dim _TimeOut As New Stopwatch
             _TimeOut.Start()
-            Do Until _TimeOut.ElapsedMilliseconds >= 50
+            Do Until _TimeOut.ElapsedMilliseconds >= ACK_TIME
                 Application.DoEvents()
             Loop
             _TimeOut.Stop()
@@ -273,13 +273,13 @@ Partial Public Class frmMain
             End If
 
             _TimeOut.Restart()
-            Do Until _TimeOut.ElapsedMilliseconds >= 50
+            Do Until _TimeOut.ElapsedMilliseconds >= ACK_TIME
                 Application.DoEvents()
             Loop
             _TimeOut.Stop()
 
             Try
-                _reply = GetSerialData(14)
+                _reply = GetSerialData(LEN_ACK)
             Catch ex As Exception
             End Try
             _repeat -= 1
@@ -644,7 +644,7 @@ Partial Public Class frmMain
         Do
             Dim _TimeOut As New Stopwatch
             _TimeOut.Start()
-            Do Until _TimeOut.ElapsedMilliseconds >= 50
+            Do Until _TimeOut.ElapsedMilliseconds >= ACK_TIME
                 Application.DoEvents()
             Loop
             _TimeOut.Stop()
@@ -657,12 +657,12 @@ Partial Public Class frmMain
             End If
 
             _TimeOut.Restart()
-            Do Until _TimeOut.ElapsedMilliseconds >= 50
+            Do Until _TimeOut.ElapsedMilliseconds >= ACK_TIME
                 Application.DoEvents()
             Loop
             _TimeOut.Stop()
             Try
-                _reply = GetSerialData(14)
+                _reply = GetSerialData(LEN_ACK)
             Catch ex As Exception
 
             End Try

@@ -189,7 +189,7 @@ Partial Public Class frmMain
             Do
                 Dim Local_Timer1 As New Stopwatch
                 Local_Timer1.Start()
-                Do Until (Local_Timer1.ElapsedMilliseconds >= 50)
+                Do Until (Local_Timer1.ElapsedMilliseconds >= ACK_TIME)
                     Application.DoEvents()
                 Loop
                 Local_Timer1.Stop()
@@ -203,7 +203,7 @@ Partial Public Class frmMain
                 ' Start after Stop resumes the same Stopwatch without resetting it, so this
                 ' threshold includes the 50 ms already spent before sending. The reply wait adds
                 ' about 930 ms, making roughly 980 ms per attempt.
-                Do Until (Local_Timer1.ElapsedMilliseconds >= 980)
+                Do Until (Local_Timer1.ElapsedMilliseconds >= PAGE_RW_TIME)
                     Application.DoEvents()
                 Loop
                 Local_Timer1.Stop()
@@ -214,7 +214,7 @@ Partial Public Class frmMain
                 ' attempt's.
                 ReDim recivedBuf(14)
                 Try
-                    recivedBuf = GetSerialData(14)
+                    recivedBuf = GetSerialData(LEN_ACK)
                 Catch ex As Exception
                     LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " & (My.Settings.ActionRepeatNumber - counterX))
                 End Try
@@ -258,7 +258,7 @@ Partial Public Class frmMain
         CommPort_Free_Timer.Start()
 
         Dim RequestData(14) As Byte
-        Dim packet_type As Byte = 18
+        Dim packet_type As Byte = CMD_RQ_INIT_SETTINGS
         Dim pack_len As UInteger
         Dim total_len As UShort = 1
 
@@ -277,7 +277,7 @@ Partial Public Class frmMain
 
                 Dim Local_Timer1 As New Stopwatch
                 Local_Timer1.Start()
-                Do Until (Local_Timer1.ElapsedMilliseconds >= 50)
+                Do Until (Local_Timer1.ElapsedMilliseconds >= ACK_TIME)
                     Application.DoEvents()
                 Loop
                 Local_Timer1.Stop()
@@ -290,7 +290,7 @@ Partial Public Class frmMain
                 If SendCommPort(SetPacket_DevMes(i, 1, 224, packet_type, 0, 0, 0, RequestData)) = False Then Exit For
                 LoggerWrite(Color.Yellow, "Send command:", "CMD_RQ_INIT_SETTINGS = " & (i + 1).ToString & " / " & total_len.ToString & " / repeat: " & (My.Settings.ActionRepeatNumber - counterX))
                 Local_Timer1.Start()
-                Do Until (Local_Timer1.ElapsedMilliseconds >= 50)
+                Do Until (Local_Timer1.ElapsedMilliseconds >= ACK_TIME)
                     Application.DoEvents()
                 Loop
                 Local_Timer1.Stop()
@@ -298,7 +298,7 @@ Partial Public Class frmMain
                 Try
                     ' The reply overwrites RequestData; if GetSerialData throws, the previous
                     ' contents stay and are passed to RecivingProccess.
-                    RequestData = GetSerialData(14)
+                    RequestData = GetSerialData(LEN_ACK)
                 Catch ex As Exception
                     LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " & (My.Settings.ActionRepeatNumber - counterX))
                 End Try
@@ -380,7 +380,7 @@ Partial Public Class frmMain
 
                 Dim Local_Timer1 As New Stopwatch
                 Local_Timer1.Start()
-                Do Until (Local_Timer1.ElapsedMilliseconds >= 50)
+                Do Until (Local_Timer1.ElapsedMilliseconds >= ACK_TIME)
                     Application.DoEvents()
                 Loop
                 Local_Timer1.Stop()
@@ -392,14 +392,14 @@ Partial Public Class frmMain
                 If SendCommPort(SetPacket_DevMes(i, 1, 224, packet_type, Fix(i / 256), (i Mod PAGE_SIZE), pack_len, RequestData)) = False Then Exit For
 
                 Local_Timer1.Start()
-                Do Until (Local_Timer1.ElapsedMilliseconds >= 980)
+                Do Until (Local_Timer1.ElapsedMilliseconds >= PAGE_RW_TIME)
                     Application.DoEvents()
                 Loop
                 Local_Timer1.Stop()
 
                 LoggerWrite(Color.Yellow, "Send command:", "CMD_WRITE_FIRMWARE PAGE = " & (i + 1).ToString & " / " & total_len.ToString & " / repeat: " & (My.Settings.ActionRepeatNumber - counter))
                 Try
-                    recivedBuf = GetSerialData(14)
+                    recivedBuf = GetSerialData(LEN_ACK)
                 Catch ex As Exception
                     LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " & (My.Settings.ActionRepeatNumber - counter))
                 End Try
@@ -441,7 +441,7 @@ Partial Public Class frmMain
 
                     Dim Local_Timer1 As New Stopwatch
                     Local_Timer1.Start()
-                    Do Until (Local_Timer1.ElapsedMilliseconds >= 50)
+                    Do Until (Local_Timer1.ElapsedMilliseconds >= ACK_TIME)
                         Application.DoEvents()
                     Loop
                     Local_Timer1.Stop()
@@ -453,14 +453,14 @@ Partial Public Class frmMain
                     If SendCommPort(SetPacket_DevMes(i, 1, 224, packet_type, Fix(i / 256), (i Mod PAGE_SIZE), 0, recivedBuf)) = False Then Exit For
 
                     Local_Timer1.Start()
-                    Do Until (Local_Timer1.ElapsedMilliseconds >= 980)
+                    Do Until (Local_Timer1.ElapsedMilliseconds >= PAGE_RW_TIME)
                         Application.DoEvents()
                     Loop
                     Local_Timer1.Stop()
 
                     LoggerWrite(Color.Yellow, "Send command:", "CMD_READ_FIRMWARE PAGE = " & (i + 1).ToString & " / " & total_len.ToString & " / repeat: " & (My.Settings.ActionRepeatNumber - counter))
                     Try
-                        recivedBuf = GetSerialData(270)
+                        recivedBuf = GetSerialData(LEN_FIRM_PAGE)
                     Catch ex As Exception
                         LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " & (My.Settings.ActionRepeatNumber - counter))
                     End Try

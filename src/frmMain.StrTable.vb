@@ -188,7 +188,7 @@ Partial Public Class frmMain
 
 
     Sub UpdateFirmWare()
-        Dim recivedPacketlth As UInt16 = 8 + 6
+        Dim recivedPacketlth As UInt16 = LEN_ACK
 
         Dim send_Packet() As Byte = {}
         ReDim send_Packet(8 + 7)
@@ -203,7 +203,7 @@ Partial Public Class frmMain
 
         Dim timeOutTimer As New Stopwatch()
         timeOutTimer.Start()
-        While timeOutTimer.ElapsedMilliseconds < 50
+        While timeOutTimer.ElapsedMilliseconds < ACK_TIME
             Application.DoEvents()
         End While
         timeOutTimer.Stop()
@@ -220,7 +220,7 @@ Partial Public Class frmMain
     End Sub
 
     Sub UpdateStrTable()
-        Dim recivedPacketlth As UInt16 = 8 + 6
+        Dim recivedPacketlth As UInt16 = LEN_ACK
 
         Dim send_Packet() As Byte = {}
         ReDim send_Packet(8 + 7)
@@ -233,7 +233,7 @@ Partial Public Class frmMain
 
         Dim timeOutTimer As New Stopwatch()
         timeOutTimer.Start()
-        While timeOutTimer.ElapsedMilliseconds < 50
+        While timeOutTimer.ElapsedMilliseconds < ACK_TIME
             Application.DoEvents()
         End While
         timeOutTimer.Stop()
@@ -263,13 +263,12 @@ Partial Public Class frmMain
         cmd_DownLoad_Str_Table.Enabled = False
 
         Dim rx_Packet(14) As Byte
-        Dim PAGE_SIZE_1 As UInt16 = 256
         Dim comm_Str As Byte = CMD_WRITE_STR_TABLE_PAGE
 
         Dim pageIndex As Integer
 
-        Dim page_end As UInt16 = 18
-        Dim tx_data(PAGE_SIZE_1 - 1) As Byte
+        Dim page_end As UInt16 = STR_TABLE_PAGES
+        Dim tx_data(PAGE_SIZE - 1) As Byte
 
         lbl_Status_Message.Text = LanguageString(27, LCID_)
         ToolStripProgressBar1.Maximum = page_end - 1
@@ -285,7 +284,7 @@ Partial Public Class frmMain
             CommPort_Free_Flag = False
             CommPort_Free_Timer.Start()
 
-            Buffer.BlockCopy(str_table_data, pageIndex * PAGE_SIZE_1, tx_data, 0, PAGE_SIZE_1)
+            Buffer.BlockCopy(str_table_data, pageIndex * PAGE_SIZE, tx_data, 0, PAGE_SIZE)
 
             Dim send_Try_Cnt As UInteger = My.Settings.ActionRepeatNumber
             Dim Ack_Okay As Boolean = False
@@ -293,7 +292,7 @@ Partial Public Class frmMain
             Do
                 Dim timeOutTimer As New Stopwatch()
                 timeOutTimer.Start()
-                While timeOutTimer.ElapsedMilliseconds < 50
+                While timeOutTimer.ElapsedMilliseconds < ACK_TIME
                     Application.DoEvents()
                 End While
                 timeOutTimer.Stop()
@@ -305,11 +304,11 @@ Partial Public Class frmMain
                                             comm_Str, _
                                             Fix(pageIndex / PAGE_SIZE), _
                                             pageIndex Mod PAGE_SIZE, _
-                                            PAGE_SIZE_1, _
+                                            PAGE_SIZE, _
                                             tx_data)) = False Then Exit For
 
                 timeOutTimer.Start()
-                While timeOutTimer.ElapsedMilliseconds < 980
+                While timeOutTimer.ElapsedMilliseconds < PAGE_RW_TIME
                     Application.DoEvents()
                 End While
                 timeOutTimer.Stop()
@@ -317,7 +316,7 @@ Partial Public Class frmMain
                             & page_end.ToString & " / repeat: " & (My.Settings.ActionRepeatNumber - send_Try_Cnt).ToString)
 
                 Try
-                    rx_Packet = GetSerialData(14)
+                    rx_Packet = GetSerialData(LEN_ACK)
                 Catch ex As Exception
                     LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " & (My.Settings.ActionRepeatNumber - send_Try_Cnt))
                 End Try
@@ -345,7 +344,7 @@ Partial Public Class frmMain
             '=====================================================================================================
             '====Read Puffer EEPROM and compare with str_table_data=====
             '====Total pages-read
-            ReDim rx_Packet(14 + 256)
+            ReDim rx_Packet(LEN_ACK + PAGE_SIZE)
             comm_Str = CMD_READ_STR_PUFFER_PAGE
             ReDim recived_data(-1)
             For pageIndex = 0 To page_end - 1
@@ -360,7 +359,7 @@ Partial Public Class frmMain
                 Do
                     Dim timeOutTimer As New Stopwatch()
                     timeOutTimer.Start()
-                    While timeOutTimer.ElapsedMilliseconds < 50
+                    While timeOutTimer.ElapsedMilliseconds < ACK_TIME
                         Application.DoEvents()
                     End While
                     timeOutTimer.Stop()
@@ -376,7 +375,7 @@ Partial Public Class frmMain
                                                 rx_Packet)) = False Then Exit For
 
                     timeOutTimer.Start()
-                    While timeOutTimer.ElapsedMilliseconds < 980
+                    While timeOutTimer.ElapsedMilliseconds < PAGE_RW_TIME
                         Application.DoEvents()
                     End While
                     timeOutTimer.Stop()
@@ -384,7 +383,7 @@ Partial Public Class frmMain
                                & page_end.ToString & " / repeat: " & (My.Settings.ActionRepeatNumber - send_Try_Cnt).ToString)
 
                     Try
-                        rx_Packet = GetSerialData(14 + 256)
+                        rx_Packet = GetSerialData(LEN_ACK + PAGE_SIZE)
                     Catch ex As Exception
                         LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " & (My.Settings.ActionRepeatNumber - send_Try_Cnt))
                     End Try
@@ -431,12 +430,12 @@ Partial Public Class frmMain
 
         TabControl1.Enabled = False
 
-        Dim rx_Packet(14 + 256) As Byte
+        Dim rx_Packet(LEN_ACK + PAGE_SIZE) As Byte
         Dim comm_Str As Byte = CMD_READ_STR_TABLE_PAGE
         ReDim recived_data(-1)
 
         Dim pageIndex As Integer
-        Dim page_end As UInt16 = 18
+        Dim page_end As UInt16 = STR_TABLE_PAGES
 
         DataGridView1.Enabled = False
         cmd_SaveToFile.Enabled = False
@@ -461,7 +460,7 @@ Partial Public Class frmMain
             Do
                 Dim timeOutTimer As New Stopwatch()
                 timeOutTimer.Start()
-                While timeOutTimer.ElapsedMilliseconds < 50
+                While timeOutTimer.ElapsedMilliseconds < ACK_TIME
                     Application.DoEvents()
                 End While
                 timeOutTimer.Stop()
@@ -477,7 +476,7 @@ Partial Public Class frmMain
                                             0, rx_Packet)) = False Then Exit For
 
                 timeOutTimer.Start()
-                While timeOutTimer.ElapsedMilliseconds < 980
+                While timeOutTimer.ElapsedMilliseconds < PAGE_RW_TIME
                     Application.DoEvents()
                 End While
                 timeOutTimer.Stop()
@@ -485,7 +484,7 @@ Partial Public Class frmMain
                             & page_end.ToString & " / repeat: " & (My.Settings.ActionRepeatNumber - send_Try_Cnt).ToString)
 
                 Try
-                    rx_Packet = GetSerialData(14 + 256)
+                    rx_Packet = GetSerialData(LEN_ACK + PAGE_SIZE)
                 Catch ex As Exception
                     LoggerWrite(Color.Pink, "No Command Ack!", " repeat: " & (My.Settings.ActionRepeatNumber - send_Try_Cnt))
                 End Try
@@ -518,7 +517,7 @@ Partial Public Class frmMain
             End Try
 
             DataGridView1.Rows.Clear()
-            For musterStr As Integer = 0 To 66
+            For musterStr As Integer = 0 To SRT_TABLE_LINE - 1
                 ' Read Name from Str_Table_0
                 Str_Data(0) = New String(System.Text.Encoding.Default.GetChars( _
                                                       recived_data, musterStr * 68 + 0, 16))
@@ -549,7 +548,7 @@ Partial Public Class frmMain
             Next
 
             'Write StrTable to Puffer
-            ReDim str_table_data(256 * 18 - 1)
+            ReDim str_table_data(PAGE_SIZE * STR_TABLE_PAGES - 1)
             System.Buffer.BlockCopy(recived_data, 0, str_table_data, 0, recived_data.Length)
 
             DataGridView1.Enabled = True
@@ -576,7 +575,7 @@ Partial Public Class frmMain
         CommPort_Free_Flag = False
         CommPort_Free_Timer.Start()
 
-        Dim recivedPacketlth As UInt16 = 8 + 6
+        Dim recivedPacketlth As UInt16 = LEN_ACK
 
         Dim send_Packet() As Byte = {}
         ReDim send_Packet(8 + 7)
@@ -588,7 +587,7 @@ Partial Public Class frmMain
 
         Dim timeOutTimer As New Stopwatch()
         timeOutTimer.Start()
-        While timeOutTimer.ElapsedMilliseconds < 50
+        While timeOutTimer.ElapsedMilliseconds < ACK_TIME
             Application.DoEvents()
         End While
         timeOutTimer.Stop()
