@@ -66,13 +66,11 @@ Partial Public Class frmMain
     Sub RqSafeCommand()
         Dim _i As Integer = 0
         Dim _repeat As UInt32
-        Dim _t As Byte
         Dim _serialdata() As Byte
 
 
         Do
             If RqSafeCommand_Flags And (2 ^ _i) Then
-                _t = CByte(_i)
                 _repeat = My.Settings.ActionRepeatNumber
                 _serialdata = Nothing
                 Dim _ack As Boolean = False
@@ -88,7 +86,7 @@ Partial Public Class frmMain
                     If Not CommPort.IsOpen Then
                         Exit Sub
                     End If
-                    If Not SendCommPort(SetPacket_DevMes(0, 1, 224, RqSafeCommand_Value(_i), 0, _t, 0, _serialdata)) Then
+                    If Not SendCommPort(SetPacket_DevMes(0, 1, 224, RqSafeCommand_Value(_i), 0, _i, 0, _serialdata)) Then
                         Exit Do
                     End If
 
@@ -224,7 +222,6 @@ Partial Public Class frmMain
 
     Sub SendPassword(password As String)
         Dim _repeat As UInt32
-        Dim _t As Byte
         Dim _serialdata() As Byte
         Dim _reply() As Byte = Nothing
         Dim _ack As Boolean = False
@@ -241,10 +238,8 @@ Partial Public Class frmMain
             password &= "."
         Loop
 
-        ReDim _serialdata(password.Length - 1)
-        _serialdata = System.Text.Encoding.UTF8.GetBytes(password.Substring(0, password.Length))
+        _serialdata = System.Text.Encoding.UTF8.GetBytes(password)
 
-        _t = CMD_PC_LOGIN
         recived_data = New Byte(-1) {}
 
         Do Until CommPort_Free_Flag
@@ -252,7 +247,7 @@ Partial Public Class frmMain
         Loop
 
         CommPort_Free_Timer.Stop()
-        CommPort_Free_Timer.Interval = CInt(CommPort_Free_Time_Setting * 1000)
+        CommPort_Free_Timer.Interval = CommPort_Free_Time_Setting * 1000
         CommPort_Free_Flag = False
         CommPort_Free_Timer.Start()
 
@@ -268,7 +263,7 @@ Partial Public Class frmMain
             If Not CommPort.IsOpen Then
                 Exit Sub
             End If
-            If Not SendCommPort(SetPacket_DevMes(0, 1, 224, _t, 0, 0, CUShort(_serialdata.Length), _serialdata)) Then
+            If Not SendCommPort(SetPacket_DevMes(0, 1, 224, CMD_PC_LOGIN, 0, 0, _serialdata.Length, _serialdata)) Then
                 Exit Do
             End If
 
@@ -608,7 +603,6 @@ Partial Public Class frmMain
     End Sub
     Sub SetCode(usercode As String, user As UShort, rights As Byte)
         Dim _repeat As UInt32
-        Dim _t As Byte
         Dim _serialdata() As Byte
         Dim _reply() As Byte = Nothing
         Dim _ack As Boolean = False
@@ -629,14 +623,12 @@ Partial Public Class frmMain
             usercode &= "."
         Loop
         usercode = usercode.Substring(0, 8)
-        ReDim _serialdata(usercode.Length - 1)
-        _serialdata = System.Text.Encoding.UTF8.GetBytes(usercode.Substring(0, usercode.Length))
+        _serialdata = System.Text.Encoding.UTF8.GetBytes(usercode)
 
-        _t = CMD_SET_CODE
         recived_data = New Byte(-1) {}
 
         CommPort_Free_Timer.Stop()
-        CommPort_Free_Timer.Interval = CInt(CommPort_Free_Time_Setting * 1000)
+        CommPort_Free_Timer.Interval = CommPort_Free_Time_Setting * 1000
         CommPort_Free_Flag = False
         CommPort_Free_Timer.Start()
 
@@ -652,7 +644,7 @@ Partial Public Class frmMain
             If Not CommPort.IsOpen Then
                 Exit Sub
             End If
-            If Not SendCommPort(SetPacket_DevMes(0, 1, 224, _t, 0, CByte(user), CUShort(_serialdata.Length), _serialdata)) Then
+            If Not SendCommPort(SetPacket_DevMes(0, 1, 224, CMD_SET_CODE, 0, user, _serialdata.Length, _serialdata)) Then
                 Exit Do
             End If
 
@@ -705,6 +697,6 @@ Partial Public Class frmMain
         txt_NewPassword1.Text = ""
         txt_NewPassword2.Text = ""
 
-        SetCode(_usercode, CUShort(cmb_Select_User.SelectedIndex), Selected_Rights_Temp)
+        SetCode(_usercode, cmb_Select_User.SelectedIndex, Selected_Rights_Temp)
     End Sub
 End Class
