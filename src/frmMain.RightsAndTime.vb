@@ -11,11 +11,6 @@ Imports System.Drawing.Design
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "Defined constants"
-    'Command codes
-
-#End Region
-
 #Region "Declarations"
 
     Public Selected_Rights() As Byte
@@ -44,7 +39,6 @@ Partial Public Class frmMain
 
         Dim AckData(-1) As Byte
         Dim i As UInteger
-        Dim Command As Byte = CMD_SET_RIGHTS
 
         ReDim recived_data(-1)
 
@@ -76,7 +70,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            If Not SendCommPort(SetPacket_DevMes(0, 1, &HE0, Command, 0, user, InData.Length, InData)) Then
+            If Not SendCommPort(SetPacket_DevMes(0, 1, &HE0, CMD_SET_RIGHTS, 0, user, InData.Length, InData)) Then
                 i = 0
                 Exit Do
             End If
@@ -136,7 +130,6 @@ Partial Public Class frmMain
 
             Dim InData(-1) As Byte
 
-            Dim Command As Byte = 0
             Dim i As UInteger
 
             ReDim recived_data(-1)
@@ -161,8 +154,8 @@ Partial Public Class frmMain
                     Exit Sub
                 End If
 
-                ' Command code 0 is sent with no data; only the acknowledgement is checked.
-                If Not SendCommPort(SetPacket_DevMes(0, 1, &HE0, Command, 0, 0, 0, InData)) Then
+                ' CMD_ACK is sent with no data; only the acknowledgement is checked.
+                If Not SendCommPort(SetPacket_DevMes(0, 1, &HE0, CMD_ACK, 0, 0, 0, InData)) Then
                     i = 0
                     Exit Do
                 End If
@@ -175,7 +168,7 @@ Partial Public Class frmMain
 
                 Try
                     ' InData is reused as the receive buffer. The send passes a data length of 0.
-                    InData = GetSerialData(&HE)
+                    InData = GetSerialData(LEN_ACK)
                 Catch ex As Exception
                 End Try
 
@@ -283,7 +276,6 @@ Partial Public Class frmMain
 
         Dim AckData(-1) As Byte
         Dim i As UInteger
-        Dim Command As Byte = CMD_SET_TIME
 
         ReDim recived_data(-1)
 
@@ -306,7 +298,7 @@ Partial Public Class frmMain
                 Exit Sub
             End If
 
-            If Not SendCommPort(SetPacket_DevMes(0, 1, &HE0, Command, 0, 0, InData.Length, InData)) Then
+            If Not SendCommPort(SetPacket_DevMes(0, 1, &HE0, CMD_SET_TIME, 0, 0, InData.Length, InData)) Then
                 i = 0
                 Exit Do
             End If

@@ -3,10 +3,6 @@ Imports System.Xml
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "Constants"
-
-#End Region
-
     Public Structure timedate
         Dim second As Int64
         Dim minute As Int64
