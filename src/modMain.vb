@@ -13,10 +13,7 @@ Module modMain
     ''' mvarMainForm is set, so load errors before that reach the user only through the MsgBox.
     ''' </summary>
     Public Sub main()
-        Dim previns As Boolean = False
-
-        previns = PrevInstance()
-        If previns = True Then
+        If PrevInstance() Then
 
             Exit Sub
 
@@ -27,7 +24,6 @@ Module modMain
 
         Try
 
-            ReDim LanguageString(0 To DefLanguageString.GetUpperBound(0), 0 To DefLanguageString.GetUpperBound(1))
             If My.Computer.FileSystem.FileExists("LngStr.res") = False Then
                 LanguageString = DefLanguageString
             Else
@@ -37,7 +33,6 @@ Module modMain
             End If
 
 
-            ReDim LogString(0 To DefLogString.GetUpperBound(0), 0 To DefLogString.GetUpperBound(1))
             If My.Computer.FileSystem.FileExists("LogStr.res") = False Then
                 LogString = DefLogString
             Else
@@ -143,8 +138,6 @@ Module modMain
                 lvi.SubItems.Add(event_str)
                 lvi.SubItems.Add(message)
 
-                Dim groupname As String = ""
-
                 lvi.BackColor = hatterszin
 
                 .Items.Add(lvi)
@@ -199,9 +192,7 @@ Module modMain
     ''' with this name, including unrelated programs with the same name.
     ''' </summary>
     Public Function PrevInstance() As Boolean
-        Dim str As Process
-        str = Process.GetCurrentProcess
-        If UBound(Process.GetProcessesByName(str.ProcessName)) > 0 Then
+        If UBound(Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)) > 0 Then
             PrevInstance = True
         Else
             PrevInstance = False
