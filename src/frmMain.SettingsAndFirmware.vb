@@ -9,13 +9,13 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Clicks are ignored while a transfer holds the port. CheckState 1 is Checked, so an
-    ''' indeterminate box counts as off. The red back colour marks the option as changed, and the
-    ''' validation button offers to write it.
+    ''' Clicks are ignored while a transfer holds the port. An indeterminate box counts as off.
+    ''' The red back colour marks the option as changed, and the validation button offers to
+    ''' write it.
     ''' </summary>
     Private Sub chk_OpenSound_Click(sender As Object, e As EventArgs) Handles chk_OpenSound.Click
         If CommPort_Free_Flag = False Then Exit Sub
-        If chk_OpenSound.CheckState = 1 Then Settings.Open_Sound = True Else Settings.Open_Sound = False
+        If chk_OpenSound.CheckState = CheckState.Checked Then Settings.Open_Sound = True Else Settings.Open_Sound = False
         chk_OpenSound.BackColor = Color.Red
         tab_settings.Focus()
         cmd_Validation.Visible = True
@@ -23,7 +23,7 @@ Partial Public Class frmMain
 
     Private Sub chk_CloseSound_Click(sender As Object, e As EventArgs) Handles chk_CloseSound.Click
         If CommPort_Free_Flag = False Then Exit Sub
-        If chk_CloseSound.CheckState = 1 Then Settings.Close_Sound = True Else Settings.Close_Sound = False
+        If chk_CloseSound.CheckState = CheckState.Checked Then Settings.Close_Sound = True Else Settings.Close_Sound = False
         chk_CloseSound.BackColor = Color.Red
         tab_settings.Focus()
         cmd_Validation.Visible = True
@@ -31,7 +31,7 @@ Partial Public Class frmMain
 
     Private Sub chk_KeySound_Click(sender As Object, e As EventArgs) Handles chk_KeySound.Click
         If CommPort_Free_Flag = False Then Exit Sub
-        If chk_KeySound.CheckState = 1 Then Settings.Key_Sound = True Else Settings.Key_Sound = False
+        If chk_KeySound.CheckState = CheckState.Checked Then Settings.Key_Sound = True Else Settings.Key_Sound = False
         chk_KeySound.BackColor = Color.Red
         tab_settings.Focus()
         cmd_Validation.Visible = True
@@ -39,7 +39,7 @@ Partial Public Class frmMain
 
     Private Sub chk_ExtAlarm_Click(sender As Object, e As EventArgs) Handles chk_ExtAlarm.Click
         If CommPort_Free_Flag = False Then Exit Sub
-        If chk_ExtAlarm.CheckState = 1 Then Settings.Ext_Alarm = True Else Settings.Ext_Alarm = False
+        If chk_ExtAlarm.CheckState = CheckState.Checked Then Settings.Ext_Alarm = True Else Settings.Ext_Alarm = False
         chk_ExtAlarm.BackColor = Color.Red
         tab_settings.Focus()
         cmd_Validation.Visible = True
@@ -47,7 +47,7 @@ Partial Public Class frmMain
 
     Private Sub chk_CodeRepeat_Click(sender As Object, e As EventArgs) Handles chk_CodeRepeat.Click
         If CommPort_Free_Flag = False Then Exit Sub
-        If chk_CodeRepeat.CheckState = 1 Then Settings.Rq_Repeat_Code = True Else Settings.Rq_Repeat_Code = False
+        If chk_CodeRepeat.CheckState = CheckState.Checked Then Settings.Rq_Repeat_Code = True Else Settings.Rq_Repeat_Code = False
         chk_CodeRepeat.BackColor = Color.Red
         tab_settings.Focus()
         cmd_Validation.Visible = True
@@ -55,7 +55,7 @@ Partial Public Class frmMain
 
     Private Sub chk_EnableBlinker_Click(sender As Object, e As EventArgs) Handles chk_EnableBlinker.Click
         If CommPort_Free_Flag = False Then Exit Sub
-        If chk_EnableBlinker.CheckState = 1 Then Settings.Enable_Blinker = True Else Settings.Enable_Blinker = False
+        If chk_EnableBlinker.CheckState = CheckState.Checked Then Settings.Enable_Blinker = True Else Settings.Enable_Blinker = False
         chk_EnableBlinker.BackColor = Color.Red
         tab_settings.Focus()
         cmd_Validation.Visible = True
@@ -63,7 +63,7 @@ Partial Public Class frmMain
 
     Private Sub chk_SilentAlarm_Click(sender As Object, e As EventArgs) Handles chk_SilentAlarm.Click
         If CommPort_Free_Flag = False Then Exit Sub
-        If chk_SilentAlarm.CheckState = 1 Then Settings.Silent_Alarm = True Else Settings.Silent_Alarm = False
+        If chk_SilentAlarm.CheckState = CheckState.Checked Then Settings.Silent_Alarm = True Else Settings.Silent_Alarm = False
         chk_SilentAlarm.BackColor = Color.Red
         tab_settings.Focus()
         cmd_Validation.Visible = True
@@ -163,7 +163,6 @@ Partial Public Class frmMain
         Dim packet_type As Byte = CMD_WRITE_SETTINGS
         Dim recivedBuf() As Byte
 
-        Dim pack_len As UInteger
         Dim total_len As UShort = 1
 
         lbl_Status_Message.Text = LanguageString(66, LCID_)
@@ -177,7 +176,7 @@ Partial Public Class frmMain
         ' While the flag is False, the handlers that check CommPort_Free_Flag return at once. The
         ' interval is CommPort_Free_Time_Setting seconds, so 5 gives 5000 ms.
         CommPort_Free_Timer.Stop()
-        CommPort_Free_Timer.Interval = CInt(CommPort_Free_Time_Setting * 1000)
+        CommPort_Free_Timer.Interval = CommPort_Free_Time_Setting * 1000
         CommPort_Free_Flag = False
         CommPort_Free_Timer.Start()
 
@@ -212,7 +211,7 @@ Partial Public Class frmMain
                 ' The buffer is re-created as 15 zero bytes on every attempt, so if GetSerialData
                 ' throws, RecivingProccess checks an empty reply instead of the previous
                 ' attempt's.
-                ReDim recivedBuf(14)
+                ReDim recivedBuf(LEN_ACK)
                 Try
                     recivedBuf = GetSerialData(LEN_ACK)
                 Catch ex As Exception
@@ -253,13 +252,12 @@ Partial Public Class frmMain
 
 
         CommPort_Free_Timer.Stop()
-        CommPort_Free_Timer.Interval = CInt(CommPort_Free_Time_Setting * 1000)
+        CommPort_Free_Timer.Interval = CommPort_Free_Time_Setting * 1000
         CommPort_Free_Flag = False
         CommPort_Free_Timer.Start()
 
         Dim RequestData(14) As Byte
         Dim packet_type As Byte = CMD_RQ_INIT_SETTINGS
-        Dim pack_len As UInteger
         Dim total_len As UShort = 1
 
         lbl_Status_Message.Text = LanguageString(67, LCID_)
@@ -352,7 +350,7 @@ Partial Public Class frmMain
         ' OverflowException here.
         total_len = Fix(FirmWareBuffer.Length / pack_len)
         ReDim RequestData((pack_len - 1))
-        ReDim recivedBuf(14)
+        ReDim recivedBuf(LEN_ACK)
 
         ' Maximum is the last page index, so the bar is full when page total_len - 1 is
         ' acknowledged.
@@ -369,7 +367,7 @@ Partial Public Class frmMain
             ' The busy timer is restarted for each page, so its timeout limits one page exchange
             ' rather than the whole upload.
             CommPort_Free_Timer.Stop()
-            CommPort_Free_Timer.Interval = CInt(CommPort_Free_Time_Setting * 1000)
+            CommPort_Free_Timer.Interval = CommPort_Free_Time_Setting * 1000
             CommPort_Free_Flag = False
             CommPort_Free_Timer.Start()
 
@@ -423,15 +421,15 @@ Partial Public Class frmMain
         If i = total_len Then
             'checksumm
             lbl_Status_Message.Text = LanguageString(71, LCID_)
-            recivedBuf = New Byte(270) {}
-            packet_type = 2
+            recivedBuf = New Byte(LEN_FIRM_PAGE) {}
+            packet_type = CMD_READ_FIRM_PAGE256
             ' The read-back is compared with recived_data below, so it starts as an empty array
             ' before the first page is requested.
             ReDim recived_data(-1)
             For i = 0 To (total_len - 1)
 
                 CommPort_Free_Timer.Stop()
-                CommPort_Free_Timer.Interval = CInt(CommPort_Free_Time_Setting * 1000)
+                CommPort_Free_Timer.Interval = CommPort_Free_Time_Setting * 1000
                 CommPort_Free_Flag = False
                 CommPort_Free_Timer.Start()
 
@@ -512,7 +510,7 @@ Partial Public Class frmMain
         ' text, so the timer is not restarted. The interval is reloaded so a changed
         ' Wait_for_Password applies next time.
         Password_Timer.Stop()
-        Password_Timer.Interval = CInt(My.Settings.Wait_for_Password * 1000)
+        Password_Timer.Interval = My.Settings.Wait_for_Password * 1000
         cmd_Password.Enabled = False
         txt_Password.Text = ""
     End Sub
@@ -535,7 +533,7 @@ Partial Public Class frmMain
         ' Each change restarts the countdown, so the entry expires Wait_for_Password seconds after
         ' the last keystroke, not the first.
         Password_Timer.Stop()
-        Password_Timer.Interval = CInt(My.Settings.Wait_for_Password * 1000)
+        Password_Timer.Interval = My.Settings.Wait_for_Password * 1000
         Password_Timer.Start()
         cmd_Password.Enabled = True
     End Sub
@@ -545,19 +543,19 @@ Partial Public Class frmMain
     ''' The button caption follows the check box: string 80 when checked, 79 otherwise.
     ''' </summary>
     Private Sub chk_OpenImed1_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chk_OpenImed1.CheckedChanged
-        If chk_OpenImed1.CheckState = 1 Then cmd_Open1.Text = LanguageString(80, LCID_) Else cmd_Open1.Text = LanguageString(79, LCID_)
+        If chk_OpenImed1.CheckState = CheckState.Checked Then cmd_Open1.Text = LanguageString(80, LCID_) Else cmd_Open1.Text = LanguageString(79, LCID_)
     End Sub
     Private Sub chk_OpenImed2_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chk_OpenImed2.CheckedChanged
-        If chk_OpenImed2.CheckState = 1 Then cmd_Open2.Text = LanguageString(80, LCID_) Else cmd_Open2.Text = LanguageString(79, LCID_)
+        If chk_OpenImed2.CheckState = CheckState.Checked Then cmd_Open2.Text = LanguageString(80, LCID_) Else cmd_Open2.Text = LanguageString(79, LCID_)
     End Sub
     Private Sub chk_OpenImed3_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chk_OpenImed3.CheckedChanged
-        If chk_OpenImed3.CheckState = 1 Then cmd_Open3.Text = LanguageString(80, LCID_) Else cmd_Open3.Text = LanguageString(79, LCID_)
+        If chk_OpenImed3.CheckState = CheckState.Checked Then cmd_Open3.Text = LanguageString(80, LCID_) Else cmd_Open3.Text = LanguageString(79, LCID_)
     End Sub
     Private Sub chk_OpenImed4_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chk_OpenImed4.CheckedChanged
-        If chk_OpenImed4.CheckState = 1 Then cmd_Open4.Text = LanguageString(80, LCID_) Else cmd_Open4.Text = LanguageString(79, LCID_)
+        If chk_OpenImed4.CheckState = CheckState.Checked Then cmd_Open4.Text = LanguageString(80, LCID_) Else cmd_Open4.Text = LanguageString(79, LCID_)
     End Sub
     Private Sub chk_OpenImedAll_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chk_OpenImedAll.CheckedChanged
-        If chk_OpenImedAll.CheckState = 1 Then cmd_OpenAll.Text = LanguageString(80, LCID_) Else cmd_OpenAll.Text = LanguageString(79, LCID_)
+        If chk_OpenImedAll.CheckState = CheckState.Checked Then cmd_OpenAll.Text = LanguageString(80, LCID_) Else cmd_OpenAll.Text = LanguageString(79, LCID_)
     End Sub
 #End Region ''ImedeOpen CheckBockStatus control
 
