@@ -248,7 +248,7 @@ Partial Public Class frmMain
 
         Dim EncryptedData(pointer - 4) As Byte
         System.Buffer.BlockCopy(rawData, 3, EncryptedData, 0, pointer - 3)
-        EncryptedData = DirectCast(DESEncrypt(EncryptedData), Byte())
+        EncryptedData = DESEncrypt(EncryptedData)
         System.Buffer.BlockCopy(EncryptedData, 0, rawData, 3, pointer - 3)
 
 
@@ -347,7 +347,7 @@ Partial Public Class frmMain
         If CRC16 = 0 Then
             Dim decryptData(point - 1 - 3) As Byte
             System.Buffer.BlockCopy(data, 1, decryptData, 0, decryptData.Length)
-            decryptData = DirectCast(DESDecrypt(decryptData), Byte())
+            decryptData = DESDecrypt(decryptData)
             System.Buffer.BlockCopy(decryptData, 0, data, 1, decryptData.Length)
             PacketPointer = data(4) + (data(3) * 256)
             If PacketPointer <> ack_id Then Return False
@@ -372,7 +372,7 @@ Partial Public Class frmMain
         Return True
     End Function
 
-    Public Function TripleDESDecrypt(ByVal cipher() As Byte)
+    Public Function TripleDESDecrypt(ByVal cipher() As Byte) As Byte()
         Dim KEY(15) As Byte
         KEY(0) = &H3A : KEY(1) = &H91 : KEY(2) = &H5C : KEY(3) = &HE2
         KEY(4) = &H07 : KEY(5) = &HB4 : KEY(6) = &H6D : KEY(7) = &H18
@@ -391,7 +391,7 @@ Partial Public Class frmMain
     End Function
 
 
-    Public Function TripleDESEncrypt(ByVal inputblock() As Byte)
+    Public Function TripleDESEncrypt(ByVal inputblock() As Byte) As Byte()
         Dim KEY(15) As Byte
         KEY(0) = &H3A : KEY(1) = &H91 : KEY(2) = &H5C : KEY(3) = &HE2
         KEY(4) = &H07 : KEY(5) = &HB4 : KEY(6) = &H6D : KEY(7) = &H18
@@ -409,7 +409,7 @@ Partial Public Class frmMain
         Return tdes.CreateEncryptor(KEY, IV).TransformFinalBlock(inputblock, 0, inputblock.Length)
     End Function
 
-    Public Function DESDecrypt(ByVal cipher() As Byte)
+    Public Function DESDecrypt(ByVal cipher() As Byte) As Byte()
         Dim KEY(7) As Byte
         KEY(0) = &H57 : KEY(1) = &HA3 : KEY(2) = &H1D : KEY(3) = &H6B
         KEY(4) = &HC8 : KEY(5) = &H34 : KEY(6) = &HF2 : KEY(7) = &H8E
@@ -425,7 +425,7 @@ Partial Public Class frmMain
         Return des.CreateDecryptor(KEY, IV).TransformFinalBlock(cipher, 0, cipher.Length)
     End Function
 
-    Public Function DESEncrypt(ByVal inputblock() As Byte)
+    Public Function DESEncrypt(ByVal inputblock() As Byte) As Byte()
 
         Dim KEY(7) As Byte
         KEY(0) = &H57 : KEY(1) = &HA3 : KEY(2) = &H1D : KEY(3) = &H6B
@@ -542,15 +542,15 @@ Partial Public Class frmMain
                 buffer(tds_length + i) = CByte((Int(file_date / (256 ^ (i - 12)))) And &HFF)
             Next
 
-            Dim shaProvider As New System.Security.Cryptography.MD5CryptoServiceProvider
+            Dim md5Provider As New System.Security.Cryptography.MD5CryptoServiceProvider
             'Compute the hash of all the file bytes except the hash bytes
-            Dim md5HashResult() As Byte = shaProvider.ComputeHash(buffer)
+            Dim md5HashResult() As Byte = md5Provider.ComputeHash(buffer)
             tds_length = buffer.Length
             ReDim Preserve buffer((tds_length + 16) - 1)
             System.Buffer.BlockCopy(md5HashResult, 0, buffer, tds_length, 16)
 
             Dim encrypted_buf() As Byte
-            encrypted_buf = DirectCast(TripleDESEncrypt(buffer), Byte())
+            encrypted_buf = TripleDESEncrypt(buffer)
 
             My.Computer.FileSystem.WriteAllBytes(IO.Path.ChangeExtension(file.FileName, ".tds"), encrypted_buf, False)
             Return True

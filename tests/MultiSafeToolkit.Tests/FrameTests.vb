@@ -12,7 +12,7 @@ Public Class FrameTests
         payload.CopyTo(plain, 7)
         plain(0) = 1 : plain(1) = &HE0 : plain(2) = CByte(pointer >> 8) : plain(3) = CByte(pointer And &HFF) : plain(4) = code
         Dim body As New List(Of Byte)({CByte(plain.Length + 2)})
-        body.AddRange(CType(form.DESEncrypt(plain), Byte()))
+        body.AddRange(form.DESEncrypt(plain))
         Dim crc As Integer = CrcOf(body)
         body.Add(CByte(crc And &HFF))
         body.Add(CByte(crc >> 8))
