@@ -86,7 +86,7 @@ Partial Public Class frmMain
     If No_Answer_Flag = False Then
       ' Or sets only bit 0 and leaves any other pending request bits as they are. The command code
       ' goes in slot 0 of RqSafeCommand_Value.
-      RqSafeCommand_Flags = RqSafeCommand_Flags Or &H1UL
+      RqSafeCommand_Flags = RqSafeCommand_Flags Or &H1
       RqSafeCommand_Value(0) = CMD_PC_EXIT
 
       Call RqSafeCommand()

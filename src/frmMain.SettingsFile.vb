@@ -311,7 +311,7 @@ Partial Public Class frmMain
         chk_EnableBlinker.BackColor = check_color
 
         ' Requires cmb_SetLng to hold at least four items, since lng can be up to 3.
-        cmb_SetLng.SelectedIndex = CInt(Settings.lng)
+        cmb_SetLng.SelectedIndex = Settings.lng
         cmb_SetLng.BackColor = mark_color
         txt_MinCodeLenght.Text = Settings.Min_Code_Length.ToString
         txt_MinCodeLenght.BackColor = mark_color
