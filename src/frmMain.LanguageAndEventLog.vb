@@ -592,8 +592,8 @@ Partial Public Class frmMain
         Dim frame_length As UInt16 = LEN_ACK
         Dim data(15) As Byte
 
-        ' Command &HE0 with a 16-byte zero payload.
-        SendCommPort(SetPacket_DevMes(0, 1, &HE0, 16, 0, 0, 0, data))
+        ' CMD_LOGG_RESET with a 16-byte zero payload.
+        SendCommPort(SetPacket_DevMes(0, 1, &HE0, CMD_LOGG_RESET, 0, 0, 0, data))
 
         LoggerWrite(Color.Yellow, "Send command:", "CMD_LOGG_RESET")
 

@@ -7,10 +7,10 @@ Partial Public Class frmMain
         End If
 
         If TabControl1.SelectedTab Is tab_opration Then
-            prb_Activity.Value = CInt(Activity_Counter * RqTime_Setting)
+            prb_Activity.Value = Activity_Counter * RqTime_Setting
 
             If Activity_Counter > 0 Then
-                Activity_Counter = CUShort(Activity_Counter - 1)
+                Activity_Counter = Activity_Counter - 1
 
                 If Rq_Send_Password_Flag Then
                     Rq_Send_Password_Flag = False
@@ -35,7 +35,7 @@ Partial Public Class frmMain
                 End If
             Else
                 RqSafeCommand_Flags = RqSafeCommand_Flags Or &H2
-                RqSafeCommand_Value(1) = 29
+                RqSafeCommand_Value(1) = CMD_PC_TIMEOUT
                 RqSafeCommand()
             End If
 
